@@ -1,0 +1,4 @@
+Module mdlMain
+    Public Sub Main()
+    End Sub
+End Module
