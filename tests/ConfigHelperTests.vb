@@ -1,0 +1,75 @@
+'MultiscreenBlank2Config.exe, started with its switches as 001 and its users start it.
+Public Class ConfigHelperTests
+    Private Function WriteUpdateIni(dir As String, exitCode As Integer) As String
+        Dim installer = Path.Combine(dir, "setup", "Installer.exe")
+        Directory.CreateDirectory(Path.GetDirectoryName(installer))
+        File.Copy(Path.Combine(StubsDir, "Installer.exe"), installer)
+        File.WriteAllText(Path.Combine(dir, "update.ini"), "[Update]" & vbCrLf & "Filename=" & installer & vbCrLf & "SetupCommandLineArgs=/verysilent /exitcode:" & exitCode & vbCrLf)
+        Return Path.Combine(dir, "setup", "installer.log")
+    End Function
+
+    <Fact>
+    Public Sub RestartWaitsForTheProcessOrTheDelayThenStartsTheProgram()
+        Dim dir = HelperDir()
+        Dim sleeper = Process.Start(New ProcessStartInfo("sleep", "3") With {.UseShellExecute = False})
+        Assert.Equal(0, RunMono(Path.Combine(dir, "MultiscreenBlank2Config.exe"), "/restart:p" & sleeper.Id))
+        Assert.True(sleeper.HasExited)
+        WaitForFile(Path.Combine(dir, "installer.log"))
+
+        File.Delete(Path.Combine(dir, "installer.log"))
+        Dim watch = Stopwatch.StartNew()
+        RunMono(Path.Combine(dir, "MultiscreenBlank2Config.exe"), "/restart:1500")
+        Assert.True(watch.ElapsedMilliseconds >= 1500)
+        WaitForFile(Path.Combine(dir, "installer.log"))
+    End Sub
+
+    <Fact>
+    Public Sub UpdateRunsThePayloadThenRelaunches()
+        Dim dir = HelperDir()
+        Dim log = WriteUpdateIni(dir, 0)
+        Dim main = Path.Combine(dir, "MultiscreenBlank2.exe")
+        RunMono(Path.Combine(dir, "MultiscreenBlank2Config.exe"), "/update /pid:999999 /restart """ & main & """")
+        Assert.Equal("/verysilent /exitcode:0", WaitForFile(log).Trim())
+        Assert.Equal("", WaitForFile(Path.Combine(dir, "installer.log")).Trim())
+    End Sub
+
+    <Fact>
+    Public Sub FailedUpdateIsReportedAndRelaunchesWithUpdateFailed()
+        Dim dir = HelperDir()
+        WriteUpdateIni(dir, 3)
+        Dim main = Path.Combine(dir, "MultiscreenBlank2.exe")
+        RunMono(Path.Combine(dir, "MultiscreenBlank2Config.exe"), "/update /pid:999999 /restart """ & main & """", "Update failed")
+        Assert.Equal("/updatefailed", WaitForFile(Path.Combine(dir, "installer.log")).Trim())
+    End Sub
+
+    <Fact>
+    Public Sub OptimizeAndClearOptimizeRunNgenOnTheFileAndExtensions()
+        Dim dir = HelperDir()
+        Dim windir = NewTempDir()
+        Dim ngenDir = Path.Combine(windir, "Microsoft.NET", "Framework64", "v4.0.30319")
+        Directory.CreateDirectory(ngenDir)
+        File.Copy(Path.Combine(StubsDir, "windir", "Microsoft.NET", "Framework64", "v4.0.30319", "ngen.exe"), Path.Combine(ngenDir, "ngen.exe"))
+        Dim ext = Path.Combine(dir, "Extensions", "Sample")
+        Directory.CreateDirectory(ext)
+        File.WriteAllText(Path.Combine(ext, "extension.ini"), "[General]" & vbCrLf & "ExecutableName=Sample.exe" & vbCrLf)
+        Dim env As New Dictionary(Of String, String) From {{"windir", windir}}
+        Dim helper = Path.Combine(dir, "MultiscreenBlank2Config.exe")
+
+        Assert.Equal(0, RunMono(helper, "/optimizeall:MultiscreenBlank2.exe", Nothing, env))
+        Assert.Equal(0, RunMono(helper, "/clearoptimizeall:MultiscreenBlank2.exe", Nothing, env))
+        Dim lines = File.ReadAllLines(Path.Combine(windir, "ngen.log"))
+        Assert.Equal({"install " & Path.Combine(dir, "MultiscreenBlank2.exe"),
+                      "install " & Path.Combine(ext, "Sample.exe"),
+                      "uninstall " & Path.Combine(dir, "MultiscreenBlank2.exe"),
+                      "uninstall " & Path.Combine(ext, "Sample.exe")}, lines)
+    End Sub
+
+    <Fact>
+    Public Sub AFailingSwitchEndsInTheHelpersMessage()
+        Dim dir = HelperDir()
+        Dim windir = NewTempDir()
+        Dim env As New Dictionary(Of String, String) From {{"windir", windir}}
+        'No ngen.exe under %windir%: the helper reports the error and ends.
+        Assert.Equal(0, RunMono(Path.Combine(dir, "MultiscreenBlank2Config.exe"), "/optimize:MultiscreenBlank2.exe", "Multiscreen Blank Installer", env))
+    End Sub
+End Class
