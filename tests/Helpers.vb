@@ -1,3 +1,5 @@
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 'Runs the built programs as their users do: mono, MONO_IOMAP=all, under the test run's Xvfb display.
 Module Helpers
     Public ReadOnly BinDir As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, ".."))
@@ -53,4 +55,91 @@ Module Helpers
         Threading.Thread.Sleep(200)
         Return IO.File.ReadAllText(file)
     End Function
+End Module
+
+'The program, started from its own folder as a user starts it, with its ini beside it.
+Public Class ProgramRun
+    Implements IDisposable
+    Public ReadOnly Dir As String = NewTempDir()
+    Public ReadOnly Exe As String = Path.Combine(Dir, "MultiscreenBlank2.exe")
+    Public Process As Process
+
+    Public ReadOnly Property IniFile As String
+        Get
+            Return Path.Combine(Dir, "MultiscreenBlank2.ini")
+        End Get
+    End Property
+
+    'Starts the program; with Accepted, from an ini in which the licence was accepted, as after a user's first start.
+    Public Sub New(Optional Accepted As Boolean = True, Optional Ini As String = "", Optional Args As String = "")
+        For Each f In Directory.GetFiles(BinDir).Where(Function(n) Not n.Contains(".ini"))
+            File.Copy(f, Path.Combine(Dir, Path.GetFileName(f)))
+        Next
+        If Accepted Then Ini = "[General]" & vbLf & "AcceptedEULAVersion = 1" & vbLf & Ini
+        If Ini <> "" Then File.WriteAllText(IniFile, Ini)
+        'Mono's X11 set-up now and then fails at start (seen just after another program ended); a user would start it again.
+        For Attempt As Integer = 1 To 3
+            Dim psi As New ProcessStartInfo("mono", """" & Exe & """ " & Args) With {.UseShellExecute = False, .WorkingDirectory = Dir}
+            psi.EnvironmentVariables("MONO_IOMAP") = "all"
+            Process = Process.Start(psi)
+            Try
+                Window = WaitForWindow(If(Accepted, "Multiscreen Blank", "Multiscreen Blank - End User License Agreement"), Process)
+                Exit For
+            Catch ex As TimeoutException When Process.HasExited AndAlso Attempt < 3
+            End Try
+        Next
+    End Sub
+
+    'Where the first window (the main window, or the licence dialog) stands.
+    Public Window As Drawing.Point
+
+    'Hands a command line to the running program, as a second start does.
+    Public Sub Send(Args As String)
+        RunMono(Exe, Args)
+        Threading.Thread.Sleep(1500)
+    End Sub
+
+    'Ends the program with /quit and returns its ini as it saved it.
+    Public Function Quit() As String
+        Send("/quit")
+        Assert.True(Process.WaitForExit(20000), "the program did not end")
+        Return File.ReadAllText(IniFile)
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Not Process.HasExited Then RunMono(Exe, "/quit")
+        If Not Process.WaitForExit(10000) Then Process.Kill()
+    End Sub
+End Class
+
+Public Module Screens
+    Private Function Xdotool(Args As String) As String
+        Dim p = Process.Start(New ProcessStartInfo("xdotool", Args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+        Dim output = p.StandardOutput.ReadToEnd()
+        p.WaitForExit()
+        Return output
+    End Function
+
+    'The top-left corner of the largest window with that exact title, waiting for it to show.
+    Public Function WaitForWindow(Title As String, Optional Owner As Process = Nothing) As Drawing.Point
+        Dim watch = Stopwatch.StartNew()
+        While watch.ElapsedMilliseconds < 30000 AndAlso Not (Owner IsNot Nothing AndAlso Owner.HasExited)
+            Dim best As Drawing.Rectangle
+            For Each id In Xdotool("search --onlyvisible --name ""^" & Title & "$""").Split({ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
+                Dim g = Xdotool("getwindowgeometry --shell " & id).Split({ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries).ToDictionary(Function(l) l.Split("="c)(0), Function(l) CInt(l.Split("="c)(1)))
+                If g("WIDTH") * g("HEIGHT") > best.Width * best.Height Then best = New Drawing.Rectangle(g("X"), g("Y"), g("WIDTH"), g("HEIGHT"))
+            Next
+            If best.Width > 50 Then Threading.Thread.Sleep(3000) : Return best.Location
+            Threading.Thread.Sleep(300)
+        End While
+        Throw New TimeoutException("No window " & Title)
+    End Function
+
+    'A click at a point of a window, as a user's.
+    Public Sub ClickAt(Window As Drawing.Point, X As Integer, Y As Integer)
+        Xdotool("mousemove " & (Window.X + X) & " " & (Window.Y + Y))
+        Threading.Thread.Sleep(300)
+        Xdotool("click 1")
+        Threading.Thread.Sleep(700)
+    End Sub
 End Module

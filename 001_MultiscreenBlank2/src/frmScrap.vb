@@ -557,7 +557,7 @@ Public Class frmScrap
     ''' Backdrop and translucency are first reset to Auto/off, so switching between two backdrop
     ''' types starts from the same state. None and Auto are treated alike.
     ''' </summary>
-    Public Sub SetDwmBackground(ByVal BackType As mdlWin32.DwmSystemBackdropType)
+    Friend Sub SetDwmBackground(ByVal BackType As mdlWin32.DwmSystemBackdropType)
         If BackType = mdlWin32.DwmSystemBackdropType.None Or BackType = mdlWin32.DwmSystemBackdropType.Auto Then
             SetWindowBackdropType(Me, mdlWin32.DwmSystemBackdropType.Auto)
             mdlWin32.SetWindowTranslucent(Me, False)

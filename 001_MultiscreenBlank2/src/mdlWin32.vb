@@ -33,6 +33,8 @@ Module mdlWin32
         Alpha = &H2
     End Enum
 
+    Public Const WS_EX_TOPMOST As Integer = &H8
+
     Public Enum WS_EX As Integer
         Transparent = &H20
         Layered = &H80000
@@ -59,8 +61,20 @@ Module mdlWin32
 #End Region
 
 #Region "Dark Titlebar"
-    <DllImport("dwmapi.dll")>
+    <DllImport("dwmapi.dll", EntryPoint:="DwmSetWindowAttribute")>
+    Private Function DwmSetWindowAttributeNative(ByVal hWnd As IntPtr, ByVal attr As Integer, ByRef attrValue As Integer, ByVal attrSize As Integer) As Integer
+    End Function
+
+    ''' <summary>
+    ''' Where the system has no window manager API (dwmapi.dll), the call does nothing and
+    ''' returns an error code, as a failed call would.
+    ''' </summary>
     Public Function DwmSetWindowAttribute(ByVal hWnd As IntPtr, ByVal attr As Integer, ByRef attrValue As Integer, ByVal attrSize As Integer) As Integer
+        Try
+            Return DwmSetWindowAttributeNative(hWnd, attr, attrValue, attrSize)
+        Catch ex As Exception When TypeOf ex Is DllNotFoundException OrElse TypeOf ex Is EntryPointNotFoundException
+            Return -1
+        End Try
     End Function
 
     ''' <summary>
@@ -412,6 +426,13 @@ Module mdlWin32
 #End Region
 
 #Region "Old Stock Icons"
+    Public Enum StockIcon As Integer
+        SIID_HELP = 23
+        SIID_WARNING = 78
+        SIID_INFO = 79
+        SIID_ERROR = 80
+    End Enum
+
     Public Enum SHSTOCKICONID As Integer
         SIID_INFO = 79
         SIID_QUESTION = 23
