@@ -75,7 +75,7 @@ Public Class ProgramRun
         For Each f In Directory.GetFiles(BinDir).Where(Function(n) Not n.Contains(".ini"))
             File.Copy(f, Path.Combine(Dir, Path.GetFileName(f)))
         Next
-        If Accepted Then Ini = "[General]" & vbLf & "AcceptedEULAVersion = 1" & vbLf & Ini
+        If Accepted Then Ini = "[General]" & vbLf & "AcceptedEULAVersion = 1" & vbLf & "TutorialFinished = True" & vbLf & Ini & vbLf & DefaultIni
         If Ini <> "" Then File.WriteAllText(IniFile, Ini)
         'Mono's X11 set-up now and then fails at start (seen just after another program ended); a user would start it again.
         For Attempt As Integer = 1 To 3
@@ -93,6 +93,24 @@ Public Class ProgramRun
     'Where the first window (the main window, or the licence dialog) stands.
     Public Window As Drawing.Point
 
+    'The window's place, no server of the vendor's (nothing listens on port 9 here), and the state written at exit.
+    Public Const DefaultIni As String = "[Window]" & vbLf & "Left = 100" & vbLf & "Top = 100" & vbLf & "Width = 568" & vbLf & "Height = 396" & vbLf &
+        "[Startup]" & vbLf & "RestoreAtStartup = True" & vbLf & "[URLs]" & vbLf & "Update = http://127.0.0.1:9/update" & vbLf & "UpdateFormUI = http://127.0.0.1:9/ui" & vbLf &
+        "FeedbackFormUI = http://127.0.0.1:9/feedback" & vbLf & "Portal = http://127.0.0.1:9/portal" & vbLf & "OnlineHelp = http://127.0.0.1:9/help" & vbLf & "UIRedir = http://127.0.0.1:9/redir?url=" & vbLf
+
+    'Ends the program and returns the command lines it wrote at exit for the screens, scraps and mirrors (Startup.RestoreAtStartup), the program's path as "msb".
+    Public Function QuitState() As List(Of String)
+        Quit()
+        Dim Script = Path.Combine(Dir, "Startup", "Startup.bat")
+        If Not File.Exists(Script) Then Return New List(Of String)
+        Return File.ReadAllLines(Script).Skip(1).Select(Function(l) l.Replace("""" & Exe & """", "msb")).ToList()
+    End Function
+
+    'A click (button 1 left, 3 right) at a point of the main window's client area.
+    Public Sub Click(X As Integer, Y As Integer, Optional Button As Integer = 1)
+        ClickAt(Window, X, Y, Button)
+    End Sub
+
     'Hands a command line to the running program, as a second start does.
     Public Sub Send(Args As String)
         RunMono(Exe, Args)
@@ -108,7 +126,13 @@ Public Class ProgramRun
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If Not Process.HasExited Then RunMono(Exe, "/quit")
-        If Not Process.WaitForExit(10000) Then Process.Kill()
+        If Not Process.WaitForExit(10000) Then
+            Process.Kill()
+            'A killed program leaves its single-instance pipe behind, which would hold up the next start.
+            For Each Pipe In Directory.GetFiles(Path.GetTempPath(), "CoreFxPipe_*")
+                File.Delete(Pipe)
+            Next
+        End If
     End Sub
 End Class
 
@@ -135,11 +159,32 @@ Public Module Screens
         Throw New TimeoutException("No window " & Title)
     End Function
 
+    'Keys typed as a user types them, to the window that has the focus; names such as Return or Escape are pressed.
+    Public Sub Keys(Text As String, Optional Named As String = "")
+        If Text <> "" Then Xdotool("type --delay 50 """ & Text & """")
+        If Named <> "" Then Xdotool("key " & Named)
+        Threading.Thread.Sleep(1000)
+    End Sub
+
+    'The colour of a point of the screen, as it shows.
+    Public Function ScreenPixel(X As Integer, Y As Integer) As Drawing.Color
+        Using Bmp As New Drawing.Bitmap(1, 1), g = Drawing.Graphics.FromImage(Bmp)
+            g.CopyFromScreen(X, Y, 0, 0, New Drawing.Size(1, 1))
+            Return Bmp.GetPixel(0, 0)
+        End Using
+    End Function
+
+    'The pointer moved to a point of a window, as a user's hand moves it (to open a submenu).
+    Public Sub MoveTo(Window As Drawing.Point, X As Integer, Y As Integer)
+        Xdotool("mousemove " & (Window.X + X) & " " & (Window.Y + Y))
+        Threading.Thread.Sleep(700)
+    End Sub
+
     'A click at a point of a window, as a user's.
-    Public Sub ClickAt(Window As Drawing.Point, X As Integer, Y As Integer)
+    Public Sub ClickAt(Window As Drawing.Point, X As Integer, Y As Integer, Optional Button As Integer = 1)
         Xdotool("mousemove " & (Window.X + X) & " " & (Window.Y + Y))
         Threading.Thread.Sleep(300)
-        Xdotool("click 1")
+        Xdotool("click " & Button)
         Threading.Thread.Sleep(700)
     End Sub
 End Module

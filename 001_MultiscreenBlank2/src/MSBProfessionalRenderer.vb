@@ -35,6 +35,8 @@ Public Class MSBProfessionalRenderer
 
         End If
         ForegroundPenDisabled = New Pen(Color.FromArgb(128, 128, 128), 1)
+        ' Mono raises RenderItemText from the base OnRenderItemText alone, so there the handler is called from the override below.
+        If IsMono() Then RemoveHandler Me.RenderItemText, AddressOf DarkToolStripProfessionalRenderer_RenderItemText
     End Sub
 
     Protected Overrides Sub OnRenderArrow(ByVal e As System.Windows.Forms.ToolStripArrowRenderEventArgs)
@@ -68,6 +70,7 @@ Public Class MSBProfessionalRenderer
 
     Protected Overrides Sub OnRenderItemText(ByVal e As System.Windows.Forms.ToolStripItemTextRenderEventArgs)
         ' Do nothing here as the DarkToolStripProfessionalRenderer_RenderItemText handler does stuff.
+        If IsMono() Then DarkToolStripProfessionalRenderer_RenderItemText(Me, e)
     End Sub
 
     Private Sub DarkToolStripProfessionalRenderer_RenderItemText(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemTextRenderEventArgs) Handles Me.RenderItemText

@@ -277,6 +277,8 @@ Partial Public Class frmMain
         Me.LoadGroups()
         Me.LoadMonitorControls()
         Me.LoadShortcuts()
+        pnlMonitorContainer.ContextMenuStrip = mnuAllContext
+        pnlMonitors.ContextMenuStrip = mnuAllContext
 
         ' Each pass sizes pnlMonitors from its current ClientSize, so the first pass can work from
         ' a stale size and the second pass settles the layout.
@@ -284,6 +286,7 @@ Partial Public Class frmMain
         Me.RescaleControls()
 
         tmrUpdate.Enabled = True
+        tmrMonitorCheck.Enabled = Config.GetBoolean("General", "AggressiveMonitorCheck", False)
 
         If Config.GetBoolean("Web", "Enabled", False) Then
             RunServer()
@@ -582,7 +585,7 @@ Partial Public Class frmMain
         Return False
     End Function
 
-    Private Sub cmdExport_Click(sender As Object, e As EventArgs)
+    Private Sub cmdExport_Click(sender As Object, e As EventArgs) Handles cmdExport.Click
         If HasAnythingToExport() Then
             Dim ContainsImages As Boolean = ScrapsContainImages()
 
@@ -926,15 +929,18 @@ Partial Public Class frmMain
                         Case "borderless"
                             'Set whether the mirror should be borderless
                             MirrorBorderless = True
-                            InitialValue += 1
+                            ' It takes no value: the token read as one is the next option.
+                            If CommandValue <> "" Then InitialValue -= 1
                         Case "fps"
                             'Set whether the mirror should display the FPS
                             MirrorShowFPS = True
-                            InitialValue += 1
+                            ' It takes no value: the token read as one is the next option.
+                            If CommandValue <> "" Then InitialValue -= 1
                         Case "nocursor"
                             'Set whether the mirror should hide the cursor
                             MirrorHideCursor = True
-                            InitialValue += 1
+                            ' It takes no value: the token read as one is the next option.
+                            If CommandValue <> "" Then InitialValue -= 1
                         Case "background"
                             'Set the mirror background
                             MirrorColor = ResolveColor(CommandValue)
@@ -1380,7 +1386,10 @@ Partial Public Class frmMain
             Groups.Add(New MonitorGroup(Names(CStr(i))))
         Next
         If Groups.Count = 0 Then Groups.Add(New MonitorGroup("Default"))
+        BuildGroupButtons()
+    End Sub
 
+    Private Sub BuildGroupButtons()
         pnlGroups.Controls.Clear()
         For i As Integer = 0 To Groups.Count - 1
             Dim btn As New Button With {.Text = Groups(i).Name, .Tag = i, .AutoSize = True, .FlatStyle = FlatStyle.Flat, .ContextMenuStrip = mnuGroupContext}
@@ -1471,11 +1480,11 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' Runs one command line, as a shortcut, a script or the web remote gives it; anything
-    ''' before the first switch (such as the program's name) is left out.
+    ''' before the first switch (such as the program's name or path) is left out.
     ''' </summary>
     Public Function RunCommandLine(ByVal Line As String) As Boolean
         Dim Args As List(Of String) = CommandLineToArgs(Line).ToList()
-        Dim First As Integer = Args.FindIndex(Function(a) a.StartsWith("/"))
+        Dim First As Integer = Args.FindIndex(Function(a) a.StartsWith("/") AndAlso Not IO.File.Exists(a))
         If First < 0 Then Return False
         Return ProcessCommandLine(New ObjectModel.ReadOnlyCollection(Of String)(Args.Skip(First).ToList()))
     End Function
@@ -1523,6 +1532,7 @@ Partial Public Class frmMain
             If m.Blanker Is Nothing OrElse m.Blanker.IsDisposed Then
                 m.Blanker = New frmBlank(m.PhysicalBounds, pnlMonitors.Controls.IndexOf(m))
                 AddHandler m.Blanker.BlankStateChanged, AddressOf Blanker_BlankStateChanged
+                AddHandler m.Blanker.BlankStateChanging, AddressOf Blanker_BlankStateChanged
             End If
             Dim Target As Double = If(ThisAction = MonitorAction.PartialDim, Opacity, 1)
             Dim b As frmBlank = m.Blanker
@@ -1570,9 +1580,10 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub Blanker_BlankStateChanged(sender As Object, e As EventArgs)
         For Each m As MonitorIcon In pnlMonitors.Controls
-            If m.Blanker Is sender AndAlso Not m.Blanker.Visible Then m.State = MonitorState.Default
+            If m.Blanker IsNot sender Then Continue For
+            m.Opacity = m.Blanker.Opacity
+            If Not m.Blanker.Visible Then m.State = MonitorState.Default : UpdateScreensaverBlock()
         Next
-        UpdateScreensaverBlock()
     End Sub
 
     Private Sub UpdateScreensaverBlock()
@@ -1809,6 +1820,393 @@ Partial Public Class frmMain
         If IO.File.Exists(Config.FileName) Then sb.AppendLine(IO.File.ReadAllText(Config.FileName))
         Return sb.ToString()
     End Function
+#End Region
+
+#Region "Monitor and group menus"
+    ''' <summary>
+    ''' The screen whose icon mnuMonitorContext opened on, and the group whose button
+    ''' mnuGroupContext opened on.
+    ''' </summary>
+    Private ContextMonitor As MonitorIcon
+    Private ContextGroup As Integer
+
+    Private Sub mnuMonitorContext_Opening(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles mnuMonitorContext.Opening
+        ContextMonitor = TryCast(mnuMonitorContext.SourceControl, MonitorIcon)
+        If ContextMonitor Is Nothing Then e.Cancel = True : Exit Sub
+        For Each Item As ToolStripItem In {mnuMonitorContextBlankThis, mnuMonitorContextSelectThis}
+            If Item.Tag Is Nothing Then Item.Tag = Item.Text
+            Item.Text = Item.Tag.Replace("{blank}", If(ContextMonitor.State = MonitorState.Default, "Blank", "Reveal")).Replace("{select}", If(ContextMonitor.Selected, "Deselect", "Select"))
+        Next
+    End Sub
+
+    Private Sub mnuMonitorContextBlankThis_Click(sender As Object, e As EventArgs) Handles mnuMonitorContextBlankThis.Click
+        SetMonitorState({ContextMonitor}, If(ContextMonitor.State = MonitorState.Default, MonitorAction.Blank, MonitorAction.Reveal), 1, False)
+    End Sub
+
+    Private Sub mnuMonitorContextSelectThis_Click(sender As Object, e As EventArgs) Handles mnuMonitorContextSelectThis.Click
+        ContextMonitor.Selected = Not ContextMonitor.Selected
+    End Sub
+
+    Private Sub mnuMonitorContextInvertSelection_Click(sender As Object, e As EventArgs) Handles mnuMonitorContextInvertSelection.Click
+        SelectMonitors(GetAllMonitorsExcept(GetSelectedMonitors()))
+    End Sub
+
+    Private Sub mnuMonitorContextBlankSelected_Click(sender As Object, e As EventArgs) Handles mnuMonitorContextBlankSelected.Click
+        SetMonitorState(GetSelectedMonitors(), MonitorAction.Blank, 1, False)
+    End Sub
+
+    Private Sub mnuMonitorContextRevealSelected_Click(sender As Object, e As EventArgs) Handles mnuMonitorContextRevealSelected.Click
+        SetMonitorState(GetSelectedMonitors(), MonitorAction.Reveal, 1, False)
+    End Sub
+
+    Private Sub mnuMonitorContextRename_Click(sender As Object, e As EventArgs) Handles mnuMonitorContextRename.Click
+        Try
+            ContextMonitor.DisplayName = InputBoxEx("Name of this screen (leave it empty for none):", mnuMonitorContextRename.Text.Replace("...", ""), ContextMonitor.DisplayName, AllowBlankText:=True)
+        Catch ex As DialogCanceledException
+            Exit Sub
+        End Try
+        ContextMonitor.Refresh()
+        SaveSettings()
+    End Sub
+
+    Private Sub mnuMonitorContextInformation_Click(sender As Object, e As EventArgs) Handles mnuMonitorContextInformation.Click
+        Dim Dpi As String = "unknown"
+        Try
+            Dim d As SizeF = GetRealScreenDPI(ContextMonitor.DeviceName)
+            Dpi = d.Width & " x " & d.Height
+        Catch ex As Exception
+        End Try
+        MsgBox("Name: " & ContextMonitor.ResolveDisplayName() & vbCrLf & "Device: " & ContextMonitor.DeviceName & vbCrLf & "Bounds: " & ContextMonitor.BoundsString & vbCrLf & "DPI: " & Dpi & vbCrLf & "Group: " & Groups(ContextMonitor.Group).Name, MsgBoxStyle.Information, mnuMonitorContextInformation.Text.Replace("...", ""))
+    End Sub
+
+    ''' <summary>
+    ''' Each command line that names this screen, copied to the clipboard when clicked.
+    ''' </summary>
+    Private Sub mnuMonitorContextCopyCommandLine_DropDownOpening(sender As Object, e As EventArgs) Handles mnuMonitorContextCopyCommandLine.DropDownOpening
+        Dim Id As String = CStr(pnlMonitors.Controls.IndexOf(ContextMonitor) + 1)
+        Dim Lines As New List(Of String)
+        For Each Action As String In {"/blank", "/reveal", "/toggle"}
+            Lines.Add(Action & " id " & Id)
+            Lines.Add(Action & " bounds " & ContextMonitor.BoundsString)
+            If ContextMonitor.DisplayName <> "" Then Lines.Add(Action & " name """ & ContextMonitor.DisplayName & """")
+        Next
+        FillCommandLineMenu(mnuMonitorContextCopyCommandLine, Lines)
+    End Sub
+
+    Private Sub mnuMonitorContextCopyCommandLine_Click(sender As Object, e As EventArgs) Handles mnuMonitorContextCopyCommandLine.Click
+        CopyCommandLine("/toggle id " & (pnlMonitors.Controls.IndexOf(ContextMonitor) + 1))
+    End Sub
+
+    Private Sub FillCommandLineMenu(ByVal Menu As ToolStripMenuItem, ByVal Lines As IEnumerable(Of String))
+        Menu.DropDownItems.Clear()
+        For Each Line As String In Lines
+            Menu.DropDownItems.Add(Line, Nothing, Sub(s, e) CopyCommandLine(Line))
+        Next
+    End Sub
+
+    Private Sub CopyCommandLine(ByVal Line As String)
+        Clipboard.SetText("multiscreenblank2 " & Line)
+    End Sub
+
+    Private Sub mnuMonitorContextMirror_Click(sender As Object, e As EventArgs) Handles mnuMonitorContextMirror.Click
+        Dim Mirror As New frmMirror(ContextMonitor)
+        Mirror.Show()
+    End Sub
+
+    Private Sub mnuMonitorContextBringBackMirrors_Click(sender As Object, e As EventArgs) Handles mnuMonitorContextBringBackMirrors.Click
+        For Each Mirror As frmMirror In My.Application.OpenForms.OfType(Of frmMirror)
+            Mirror.WindowState = FormWindowState.Normal
+            Mirror.Location = ContextMonitor.PhysicalBounds.Location
+            Mirror.BringToFront()
+        Next
+    End Sub
+
+    Private Sub mnuMonitorContextCloseAllMirrors_Click(sender As Object, e As EventArgs) Handles mnuMonitorContextCloseAllMirrors.Click
+        For Each Mirror As frmMirror In My.Application.OpenForms.OfType(Of frmMirror).Where(Function(f) f.PhysicalBounds = ContextMonitor.PhysicalBounds).ToList()
+            Mirror.Close()
+        Next
+    End Sub
+
+    Private Sub mnuMonitorContextFreeze_Click(sender As Object, e As EventArgs) Handles mnuMonitorContextFreeze.Click
+        RunCommandLine("/freeze id " & (pnlMonitors.Controls.IndexOf(ContextMonitor) + 1))
+    End Sub
+
+    Private Sub mnuMonitorContextGroup_DropDownOpening(sender As Object, e As EventArgs) Handles mnuMonitorContextGroup.DropDownOpening
+        mnuMonitorContextGroup.DropDownItems.Clear()
+        For i As Integer = 0 To Groups.Count - 1
+            Dim Group As Integer = i
+            Dim Item = DirectCast(mnuMonitorContextGroup.DropDownItems.Add(Groups(i).Name, GroupRectImage(i, New Size(16, 16)), Sub(s, ev) MoveToGroup({ContextMonitor}, Group)), ToolStripMenuItem)
+            Item.Checked = (ContextMonitor.Group = i)
+        Next
+    End Sub
+
+    Private Sub mnuMonitorContextGroup_Click(sender As Object, e As EventArgs) Handles mnuMonitorContextGroup.Click
+        mnuMonitorContextGroup_DropDownOpening(sender, e)
+    End Sub
+
+    Private Sub MoveToGroup(ByVal Monitors As IEnumerable(Of MonitorIcon), ByVal Group As Integer)
+        For Each m As MonitorIcon In Monitors
+            m.Group = Group
+        Next
+        SaveSettings()
+    End Sub
+
+    Private Sub mnuAllContextBlankAll_Click(sender As Object, e As EventArgs) Handles mnuAllContextBlankAll.Click, mnuAppContextBlankAll.Click
+        BlankAll()
+    End Sub
+
+    Private Sub mnuAllContextBlankAllButPrimary_Click(sender As Object, e As EventArgs) Handles mnuAllContextBlankAllButPrimary.Click, mnuAppContextBlankAllButMain.Click
+        SetMonitorState(GetAllMonitorsExcept(GetPrimaryMonitor()), MonitorAction.Blank, 1, False)
+    End Sub
+
+    Private Sub mnuAllContextRevealAll_Click(sender As Object, e As EventArgs) Handles mnuAllContextRevealAll.Click, mnuAppContextRevealAll.Click
+        RevealAll()
+    End Sub
+
+    Private Sub mnuAllContextRevealAllButPrimary_Click(sender As Object, e As EventArgs) Handles mnuAllContextRevealAllButPrimary.Click
+        SetMonitorState(GetAllMonitorsExcept(GetPrimaryMonitor()), MonitorAction.Reveal, 1, False)
+    End Sub
+
+    Private Sub mnuAllContextSelectAll_Click(sender As Object, e As EventArgs) Handles mnuAllContextSelectAll.Click
+        SelectMonitors(GetAllMonitorsExcept())
+    End Sub
+
+    Private Sub mnuAllContextSelectAllButPrimary_Click(sender As Object, e As EventArgs) Handles mnuAllContextSelectAllButPrimary.Click
+        SelectMonitors(GetAllMonitorsExcept(GetPrimaryMonitor()))
+    End Sub
+
+    Private Sub ClearSelection(sender As Object, e As EventArgs) Handles pnlMainContainer.Click, pnlMonitorContainer.Click, pnlMonitors.Click, pnlGroups.Click
+        SelectMonitors({})
+    End Sub
+
+    ''' <summary>
+    ''' Outlines each physical display, so that the virtual screens split from it show together.
+    ''' </summary>
+    Private Sub pnlMonitors_Paint(sender As Object, e As PaintEventArgs) Handles pnlMonitors.Paint
+        If PhysicalScreens Is Nothing OrElse VirtualDesktopBounds.Width = 0 Then Exit Sub
+        Dim Scale As Double = Math.Min(pnlMonitors.ClientSize.Width / VirtualDesktopBounds.Width, pnlMonitors.ClientSize.Height / VirtualDesktopBounds.Height)
+        Using p As New Pen(If(IsDarkTheme, Color.Gray, Color.DarkGray)) With {.DashStyle = Drawing2D.DashStyle.Dot}
+            For Each b As Rectangle In PhysicalScreens
+                e.Graphics.DrawRectangle(p, CInt((b.X - VirtualDesktopBounds.X) * Scale), CInt((b.Y - VirtualDesktopBounds.Y) * Scale), CInt(b.Width * Scale) - 1, CInt(b.Height * Scale) - 1)
+            Next
+        End Using
+    End Sub
+
+    Private Sub frmMain_Layout(sender As Object, e As LayoutEventArgs) Handles Me.Layout
+        ' The group bar grows with its buttons; the screens move below it.
+        If pnlMainContainer.Top <> pnlGroups.Top + pnlGroups.Height Then RescaleControls()
+    End Sub
+
+    Private Function GroupMonitors(ByVal Group As Integer) As MonitorIcon()
+        Return GetMonitorBoundsFromString("group", CStr(Group)).ToArray()
+    End Function
+
+    ''' <summary>
+    ''' A new group, named by the user, that the selected screens join.
+    ''' </summary>
+    Private Sub NewGroup(sender As Object, e As EventArgs) Handles mnuAllContextNewGroup.Click, mnuGroupContextNewGroup.Click, mnuGroupContainerContextNewGroup.Click
+        Dim Name As String = InputBoxEx("Name of the new group:", "New group")
+        If Name = "" Then Exit Sub
+        Groups.Add(New MonitorGroup(Name))
+        MoveToGroup(GetSelectedMonitors(), Groups.Count - 1)
+        BuildGroupButtons()
+    End Sub
+
+    Private Sub mnuGroupContext_Opening(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles mnuGroupContext.Opening
+        ContextGroup = CInt(mnuGroupContext.SourceControl.Tag)
+        ' The first group is where the screens of a deleted group go, so it stays.
+        mnuGroupContextDeleteGroup.Enabled = ContextGroup > 0
+    End Sub
+
+    Private Sub mnuGroupContextRenameGroup_Click(sender As Object, e As EventArgs) Handles mnuGroupContextRenameGroup.Click
+        Dim Name As String = InputBoxEx("New name of the group:", mnuGroupContextRenameGroup.Text.Replace("...", ""), Groups(ContextGroup).Name)
+        If Name = "" Then Exit Sub
+        Groups(ContextGroup).Name = Name
+        BuildGroupButtons()
+        SaveSettings()
+    End Sub
+
+    Private Sub mnuGroupContextDeleteGroup_Click(sender As Object, e As EventArgs) Handles mnuGroupContextDeleteGroup.Click
+        For Each m As MonitorIcon In pnlMonitors.Controls
+            If m.Group = ContextGroup Then m.Group = 0 Else If m.Group > ContextGroup Then m.Group -= 1
+        Next
+        Groups.RemoveAt(ContextGroup)
+        BuildGroupButtons()
+        SaveSettings()
+    End Sub
+
+    Private Sub mnuGroupContextSelectGroup_Click(sender As Object, e As EventArgs) Handles mnuGroupContextSelectGroup.Click
+        SelectMonitors(GroupMonitors(ContextGroup))
+    End Sub
+
+    Private Sub mnuGroupContextSelectAllButGroup_Click(sender As Object, e As EventArgs) Handles mnuGroupContextSelectAllButGroup.Click
+        SelectMonitors(GetAllMonitorsExcept(GroupMonitors(ContextGroup)))
+    End Sub
+
+    Private Sub mnuGroupContextBlankGroup_Click(sender As Object, e As EventArgs) Handles mnuGroupContextBlankGroup.Click
+        SetMonitorState(GroupMonitors(ContextGroup), MonitorAction.Blank, 1, False)
+    End Sub
+
+    Private Sub mnuGroupContextRevealGroup_Click(sender As Object, e As EventArgs) Handles mnuGroupContextRevealGroup.Click
+        SetMonitorState(GroupMonitors(ContextGroup), MonitorAction.Reveal, 1, False)
+    End Sub
+
+    Private Sub mnuGroupContextCopyCommandLine_DropDownOpening(sender As Object, e As EventArgs) Handles mnuGroupContextCopyCommandLine.DropDownOpening
+        FillCommandLineMenu(mnuGroupContextCopyCommandLine, {"/blank", "/reveal", "/toggle"}.Select(Function(a) a & " group " & ContextGroup))
+    End Sub
+#End Region
+
+#Region "Tray menu and buttons"
+    Private Sub mnuAppContextRestore_Click(sender As Object, e As EventArgs) Handles mnuAppContextRestore.Click, tray.DoubleClick
+        Restore()
+    End Sub
+
+    ''' <summary>
+    ''' One item per screen, its state checked, that does Action to it (at a level chosen from
+    ''' LoadDimLevels' levels for the dims).
+    ''' </summary>
+    Private Sub FillScreenMenu(ByVal Menu As ToolStripMenuItem, ByVal Action As MonitorAction)
+        Menu.DropDownItems.Clear()
+        For Each m As MonitorIcon In pnlMonitors.Controls
+            Dim Monitor As MonitorIcon = m
+            Dim Item As New ToolStripMenuItem(m.ResolveDisplayName()) With {.Checked = m.State <> MonitorState.Default}
+            If Action = MonitorAction.PartialDim Then
+                Item.DropDownItems.AddRange(DimLevelItems({Monitor}))
+            ElseIf Menu Is mnuAppContextMirrorScreen Then
+                AddHandler Item.Click, Sub(s, e) Call New frmMirror(Monitor).Show()
+            Else
+                AddHandler Item.Click, Sub(s, e) SetMonitorState({Monitor}, Action, 1, False)
+            End If
+            Menu.DropDownItems.Add(Item)
+        Next
+    End Sub
+
+    Private Function DimLevelItems(ByVal Monitors() As MonitorIcon) As ToolStripItem()
+        Return DimLevels.Select(Function(Level) New ToolStripMenuItem(CStr(Level * 100) & "%", DimLevelImage(Level, New Size(16, 16)), Sub(s, e) SetMonitorState(Monitors, MonitorAction.PartialDim, Level, False))).ToArray()
+    End Function
+
+    Private Sub mnuAppContextToggleScreen_DropDownOpening(sender As Object, e As EventArgs) Handles mnuAppContextToggleScreen.DropDownOpening
+        FillScreenMenu(mnuAppContextToggleScreen, MonitorAction.Toggle)
+    End Sub
+
+    Private Sub mnuAppContextDimScreen_DropDownOpening(sender As Object, e As EventArgs) Handles mnuAppContextDimScreen.DropDownOpening
+        FillScreenMenu(mnuAppContextDimScreen, MonitorAction.PartialDim)
+    End Sub
+
+    Private Sub mnuAppContextMirrorScreen_DropDownOpening(sender As Object, e As EventArgs) Handles mnuAppContextMirrorScreen.DropDownOpening
+        FillScreenMenu(mnuAppContextMirrorScreen, MonitorAction.Blank)
+    End Sub
+
+    Private Sub mnuAppContextMirrorScreen_Click(sender As Object, e As EventArgs) Handles mnuAppContextMirrorScreen.Click
+        mnuAppContextMirrorScreen_DropDownOpening(sender, e)
+    End Sub
+
+    ''' <summary>
+    ''' One item per group, that blanks, dims or reveals its screens.
+    ''' </summary>
+    Private Sub FillGroupMenu(sender As Object, e As EventArgs) Handles mnuAppContextBlankGroup.DropDownOpening, mnuAppContextRevealGroup.DropDownOpening, mnuAppContextDimGroup.DropDownOpening, mnuAppContextBlankGroup.Click
+        Dim Menu As ToolStripMenuItem = sender
+        Menu.DropDownItems.Clear()
+        For i As Integer = 0 To Groups.Count - 1
+            Dim Monitors() As MonitorIcon = GroupMonitors(i)
+            Dim Item As New ToolStripMenuItem(Groups(i).Name, GroupRectImage(i, New Size(16, 16)))
+            If Menu Is mnuAppContextDimGroup Then
+                Item.DropDownItems.AddRange(DimLevelItems(Monitors))
+            Else
+                AddHandler Item.Click, Sub(s, ev) SetMonitorState(Monitors, If(Menu Is mnuAppContextRevealGroup, MonitorAction.Reveal, MonitorAction.Blank), 1, False)
+            End If
+            Menu.DropDownItems.Add(Item)
+        Next
+    End Sub
+
+    Private Sub mnuAppContextForceReload_Click(sender As Object, e As EventArgs) Handles mnuAppContextForceReload.Click, mnuAppContextReload.Click
+        MonitorConfigChanged(True)
+    End Sub
+
+    Private Sub NewScrap(sender As Object, e As EventArgs) Handles mnuAppContextNewTearoff.Click, cmdNewScrap.Click
+        Dim Scrap As New frmScrap
+        Scrap.Show()
+    End Sub
+
+    Private Sub mnuAppContextCloseAllTearoff_Click(sender As Object, e As EventArgs) Handles mnuAppContextCloseAllTearoff.Click
+        For Each Scrap As frmScrap In My.Application.OpenForms.OfType(Of frmScrap).ToList()
+            Scrap.Close()
+        Next
+    End Sub
+
+    Private Sub FreezePart(sender As Object, e As EventArgs) Handles mnuAppContextFreezePart.Click, cmdFreezePart.Click
+        NewSnipScrap()
+    End Sub
+
+    Private Sub cmdMirrorRegion_Click(sender As Object, e As EventArgs) Handles cmdMirrorRegion.Click
+        RegionMirror()
+    End Sub
+
+    Private Sub ShowSettings(sender As Object, e As EventArgs) Handles mnuAppContextSettings.Click, cmdSettings.Click
+        frmSettings.Show()
+        frmSettings.Activate()
+    End Sub
+
+    Private Sub mnuAppContextExit_Click(sender As Object, e As EventArgs) Handles mnuAppContextExit.Click
+        CloseApp(False)
+    End Sub
+
+    Private Sub cmdButton_MouseEnter(sender As Object, e As EventArgs) Handles cmdNewScrap.MouseEnter, cmdFreezePart.MouseEnter, cmdMirrorRegion.MouseEnter, cmdSettings.MouseEnter, cmdExport.MouseEnter, cmdWeb.MouseEnter
+        sender.BackColor = If(IsDarkTheme, Color.FromArgb(64, 64, 64), Color.FromArgb(224, 224, 224))
+    End Sub
+
+    Private Sub cmdButton_MouseLeave(sender As Object, e As EventArgs) Handles cmdNewScrap.MouseLeave, cmdFreezePart.MouseLeave, cmdMirrorRegion.MouseLeave, cmdSettings.MouseLeave, cmdExport.MouseLeave, cmdWeb.MouseLeave
+        sender.BackColor = Color.Transparent
+    End Sub
+
+    Private Sub mnuAppContextDebugMsgbox_Click(sender As Object, e As EventArgs) Handles mnuAppContextDebugMsgbox.Click
+        MsgBoxEx("DebugMsgbox", "This is a sample message.", "It has a heading, this text, a check box and two buttons.", Me.Text, DialogButtonFlags.Yes Or DialogButtonFlags.No, Nothing, DialogIcon.Information, Nothing, True, False, "", "", "", "", "", "", "", "", "", "", Nothing)
+    End Sub
+
+    Private Sub mnuAppContextDebugReload_Click(sender As Object, e As EventArgs) Handles mnuAppContextDebugReload.Click
+        MonitorConfigChanged()
+    End Sub
+
+    Private Sub mnuAppContextDebugUpdate_Click(sender As Object, e As EventArgs) Handles mnuAppContextDebugUpdate.Click
+        UpdateNotifier.SetUpdateStatus(AppUpdateStatus.AvailableToDownload)
+    End Sub
+
+    Private Sub DumpHardwareConfigToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DumpHardwareConfigToolStripMenuItem.Click
+        MsgBox(DumpHardwareConfig(), MsgBoxStyle.Information, DumpHardwareConfigToolStripMenuItem.Text)
+    End Sub
+
+    ''' <summary>
+    ''' General.TrayLeftClickAction and TrayMiddleClickAction: a command line for that click.
+    ''' </summary>
+    Private Sub tray_MouseClick(sender As Object, e As MouseEventArgs) Handles tray.MouseClick
+        Dim Action As String = ""
+        If e.Button = MouseButtons.Left Then Action = Config.GetString("General", "TrayLeftClickAction", "")
+        If e.Button = MouseButtons.Middle Then Action = Config.GetString("General", "TrayMiddleClickAction", "")
+        If Action <> "" Then RunCommandLine(Action)
+    End Sub
+
+    Private Sub lblReloadConfig_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lblReloadConfig.LinkClicked
+        If CInt(e.Link.LinkData) = 1 Then
+            MonitorConfigChanged(True)
+        Else
+            ReloadPending = False
+            lblReloadConfig.Visible = False
+            mnuAppContextReload.Visible = False
+            UpdateTrayIcon()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' With General.AggressiveMonitorCheck, a change of the displays that no message told of.
+    ''' </summary>
+    Private Sub tmrMonitorCheck_Tick(sender As Object, e As EventArgs) Handles tmrMonitorCheck.Tick
+        If Not ReloadPending AndAlso Not Screen.AllScreens.Select(Function(s) s.Bounds).SequenceEqual(PhysicalScreens) Then MonitorConfigChanged()
+    End Sub
+
+    Private Sub OpenWebRemote(sender As Object, e As EventArgs) Handles cmdWeb.Click, mnuWeb.Click
+        If Not IsServerRunning() Then RunServer()
+        Process.Start(url)
+    End Sub
 #End Region
 
 #Region "UI Objects"

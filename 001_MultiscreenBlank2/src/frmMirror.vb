@@ -61,9 +61,9 @@ Partial Public Class frmMirror
         On Error Resume Next
 
         Dim CommandLine As String = "multiscreenblank2 /mirror " &
-            "region " & RectToStr(DesktopBounds) & " to region " & RectToStr(New Rectangle(Location, Size))
+            "region " & RectToStr(PhysicalBounds) & " to region " & RectToStr(New Rectangle(Location, Size))
 
-        If ID <> "" Then CommandLine &= " id " & ID
+        If ID <> "" Then CommandLine &= " tag " & ID
 
         ' The flip flags produce a single flip option, with both at once written as "both".
         If FlipHorizontal AndAlso FlipVertical Then
@@ -79,7 +79,7 @@ Partial Public Class frmMirror
         If mnuContextShowCursor.Checked = False Then CommandLine &= " nocursor"
 
         'Back color
-        If BackColor <> Color.Black Then CommandLine &= " background=" & ColorToHTML(BackColor, False)
+        If BackColor <> Color.Black Then CommandLine &= " background " & ColorToHTML(BackColor, False)
 
         'Effects
 
@@ -91,7 +91,7 @@ Partial Public Class frmMirror
         ' ",invert,pixelize" becomes "invert,pixelize".
         Effect = Effect.Trim(","c)
 
-        If Effect <> "" Then CommandLine &= " effect=" & Effect
+        If Effect <> "" Then CommandLine &= " effect " & Effect
 
         Return CommandLine
 

@@ -656,7 +656,7 @@ Public Class frmScrap
         End If
         ' ID is written unquoted, so an ID containing spaces splits into several arguments.
         If Me.ID <> "" Then
-            ret = ret & " id " & ID
+            ret = ret & " tag " & ID
         End If
         Return ret
     End Function

@@ -497,7 +497,13 @@ Module mdlWin32
     ''' </summary>
     Public Function CommandLineToArgs(ByVal commandLine As String) As String()
         Dim argc As Integer
-        Dim argv As IntPtr = CommandLineToArgvW(commandLine, argc)
+        Dim argv As IntPtr
+        Try
+            argv = CommandLineToArgvW(commandLine, argc)
+        Catch ex As Exception When TypeOf ex Is DllNotFoundException OrElse TypeOf ex Is EntryPointNotFoundException
+            ' Without shell32: arguments split at spaces outside double quotes, the quotes dropped.
+            Return Text.RegularExpressions.Regex.Matches(commandLine, "(""[^""]*""|[^\s""]+)+").Cast(Of Text.RegularExpressions.Match).Select(Function(m) m.Value.Replace("""", "")).ToArray()
+        End Try
         ' Zero means failure. Because SetLastError is True, the Win32Exception picks up that error
         ' code.
         If argv = IntPtr.Zero Then Throw New Win32Exception()
