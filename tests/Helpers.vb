@@ -180,6 +180,23 @@ Public Module Screens
         Threading.Thread.Sleep(700)
     End Sub
 
+    'Waits for a message box with that title (a small window) and answers it with Return.
+    Public Sub AnswerMessage(Title As String)
+        Dim watch = Stopwatch.StartNew()
+        While watch.ElapsedMilliseconds < 20000
+            For Each id In Xdotool("search --onlyvisible --name ""^" & Title & "$""").Split({ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
+                If Xdotool("getwindowgeometry --shell " & id).Split({ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries).Any(Function(l) l.StartsWith("HEIGHT=") AndAlso CInt(l.Substring(7)) < 300) Then
+                    Threading.Thread.Sleep(500)
+                    Xdotool("key --window " & id & " Return")
+                    Threading.Thread.Sleep(1000)
+                    Exit Sub
+                End If
+            Next
+            Threading.Thread.Sleep(300)
+        End While
+        Throw New TimeoutException("No message " & Title)
+    End Sub
+
     'A click at a point of a window, as a user's.
     Public Sub ClickAt(Window As Drawing.Point, X As Integer, Y As Integer, Optional Button As Integer = 1)
         Xdotool("mousemove " & (Window.X + X) & " " & (Window.Y + Y))

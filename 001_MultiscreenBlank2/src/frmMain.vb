@@ -1976,6 +1976,8 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub ClearSelection(sender As Object, e As EventArgs) Handles pnlMainContainer.Click, pnlMonitorContainer.Click, pnlMonitors.Click, pnlGroups.Click
+        ' A right click opens a menu for the selection instead.
+        If TypeOf e Is MouseEventArgs AndAlso DirectCast(e, MouseEventArgs).Button <> MouseButtons.Left Then Exit Sub
         SelectMonitors({})
     End Sub
 
