@@ -1767,7 +1767,9 @@ Partial Public Class frmMain
             Dim Line As String = Context.Request.QueryString("line")
             If Context.Request.Url.AbsolutePath = "/command" Then
                 Try
-                    Answer = If(Me.Invoke(Function() RunCommandLine(Line)), "OK", "Done")
+                    If Not CommandLineToArgs(Line).Any(Function(a) a.StartsWith("/")) Then Throw New ArgumentException("not a command line: " & Line)
+                    Me.Invoke(Sub() RunCommandLine(Line))
+                    Answer = "OK"
                 Catch ex As Exception
                     Status = 400
                     Answer = "Error: " & ex.Message
