@@ -168,6 +168,7 @@ Partial Public Class frmSettings
                 Config.WriteString(i.Key, i.Value)
             End If
         Next
+        Config.Save(ConfigFileFormat.Sectioned, 1)
         cmdApply.Enabled = False
         SettingsQueue.Clear()
         ' Reapplied because a queued Theme change only takes effect here.
@@ -258,6 +259,8 @@ Partial Public Class frmSettings
             ' Keeps the Save button enabled state in step with the flag.
             _VirtualChanged = value
             cmdVirtualSave.Enabled = value
+            ' A changed layout reaches the main window through Apply.
+            If value Then cmdApply.Enabled = True
         End Set
     End Property
 
@@ -1082,6 +1085,8 @@ Partial Public Class frmSettings
     End Sub
 
     Private Sub cmdApply_Click(sender As Object, e As EventArgs) Handles cmdApply.Click
+        If VirtualChanged Then SaveVirtualScreenLayout()
+        If ShortcutsChanged Then SaveShortcuts()
         ApplySettings()
         frmMain.ReloadSettings()
     End Sub
