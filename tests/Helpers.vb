@@ -71,17 +71,18 @@ Public Class ProgramRun
     End Property
 
     'Starts the program; with Accepted, from an ini in which the licence was accepted, as after a user's first start.
-    Public Sub New(Optional Accepted As Boolean = True, Optional Ini As String = "", Optional Args As String = "")
+    Public Sub New(Optional Accepted As Boolean = True, Optional Ini As String = "", Optional Args As String = "", Optional Wait As Boolean = True)
         For Each f In Directory.GetFiles(BinDir).Where(Function(n) Not n.Contains(".ini"))
             File.Copy(f, Path.Combine(Dir, Path.GetFileName(f)))
         Next
-        If Accepted Then Ini = "[General]" & vbLf & "AcceptedEULAVersion = 1" & vbLf & "TutorialFinished = True" & vbLf & Ini & vbLf & DefaultIni
+        If Accepted Then Ini = "[General]" & vbLf & "AcceptedEULAVersion = 1" & vbLf & "TutorialFinished = True" & vbLf & DefaultIni & Ini
         If Ini <> "" Then File.WriteAllText(IniFile, Ini)
         'Mono's X11 set-up now and then fails at start (seen just after another program ended); a user would start it again.
         For Attempt As Integer = 1 To 3
             Dim psi As New ProcessStartInfo("mono", """" & Exe & """ " & Args) With {.UseShellExecute = False, .WorkingDirectory = Dir}
             psi.EnvironmentVariables("MONO_IOMAP") = "all"
             Process = Process.Start(psi)
+            If Not Wait Then Exit Sub
             Try
                 Window = WaitForWindow(If(Accepted, "Multiscreen Blank", "Multiscreen Blank - End User License Agreement"), Process)
                 Exit For

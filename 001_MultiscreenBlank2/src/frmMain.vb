@@ -1790,6 +1790,43 @@ Partial Public Class frmMain
 
 #Region "Updates and feedback"
     ''' <summary>
+    ''' The update status, in the link, the checking label, the tray's install item and its dot.
+    ''' </summary>
+    Private Sub UpdateNotifier_UpdateStatuseChanged(sender As Object, e As EventArgs) Handles UpdateNotifier.UpdateStatuseChanged
+        If InvokeRequired Then
+            BeginInvoke(Sub() UpdateNotifier_UpdateStatuseChanged(sender, e))
+            Exit Sub
+        End If
+        Dim Status As AppUpdateStatus = CType(e, UpdateEventArgs).Status
+        lblChecking.Visible = (Status = AppUpdateStatus.CheckInProgress)
+        lnkUpdate.Visible = Not (Status = AppUpdateStatus.NoUpdate Or Status = AppUpdateStatus.CheckInProgress)
+        lnkUpdate.Text = If(Status = AppUpdateStatus.CheckFailed, "Update check failed", UpdateStatusToString(Status))
+        lnkUpdate.LinkColor = If(Status = AppUpdateStatus.CheckFailed, Color.DarkRed, GetUpdateColor(Status, False, IsDarkTheme))
+        ToolTip1.SetToolTip(lnkUpdate, If(Status = AppUpdateStatus.CheckFailed, LastUpdateFailReason, ""))
+        UpdateMenu(mnuAppContextInstallUpdate)
+        UpdateTrayIcon()
+    End Sub
+
+    ''' <summary>
+    ''' The periodic check that Updater.Mode and Updater.Frequency ask for.
+    ''' </summary>
+    Private Sub tmrUpdate_Tick(sender As Object, e As EventArgs) Handles tmrUpdate.Tick
+        tmrUpdate.Interval = 3600000
+        If ShouldCheckForUpdates() Then
+            CheckForUpdates()
+            SetUpdateLastCheck()
+        End If
+    End Sub
+
+    Private Sub ShowUpdate(sender As Object, e As EventArgs) Handles lnkUpdate.LinkClicked, mnuAppContextInstallUpdate.Click
+        ShowUpdateUI()
+    End Sub
+
+    Private Sub mnuAppContextFeedback_Click(sender As Object, e As EventArgs) Handles mnuAppContextFeedback.Click
+        frmFeedbackWeb.Show()
+    End Sub
+
+    ''' <summary>
     ''' Tells the user through the tray that a downloaded update is ready to install.
     ''' </summary>
     Public Sub PromptUpdateInstall()

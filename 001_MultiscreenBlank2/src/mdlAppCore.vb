@@ -43,7 +43,7 @@ Module mdlAppCore
         Select Case Dir.ToLower()
             Case "update"
                 ' Updates go under the user's temp folder, not the program folder.
-                Return Path.Combine(Path.GetTempPath(), "MultiscreenBlank\Update")
+                Return Path.Combine(Path.GetTempPath(), "MultiscreenBlank", "Update")
             Case Else
                 ' Any other name is a subfolder of the startup folder. A rooted name is returned
                 ' as given, because Path.Combine discards the first part.

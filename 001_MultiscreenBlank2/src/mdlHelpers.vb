@@ -172,7 +172,11 @@ Public Module mdlHelpers
         Dim bmpIcon As Icon = Icon.FromHandle(iconHandle)
         Dim copyIcon = New Icon(bmpIcon, bmpIcon.Size)
         ' The handle must be destroyed only after the copy, because the copy reads from it.
-        DestroyIcon(bmpIcon.Handle)
+        Try
+            DestroyIcon(bmpIcon.Handle)
+        Catch ex As Exception When TypeOf ex Is DllNotFoundException OrElse TypeOf ex Is EntryPointNotFoundException
+            ' Without user32 the runtime that made the handle frees it.
+        End Try
         Return copyIcon
     End Function
     ''' <summary>

@@ -1,0 +1,59 @@
+'Updates against the stand-in update server on this machine, and the helper that installs them.
+Public Class UpdateTests
+    Private ReadOnly UpdateDir As String = Path.Combine(Path.GetTempPath(), "MultiscreenBlank", "Update")
+
+    'The stand-in server on a free port, offering version 2.0.0 (the program is 1.0.0) with the stand-in installer.
+    Private Function StartServer(ByRef Port As Integer, SetupArgs As String) As Process
+        Dim Folder = NewTempDir()
+        File.Copy(Path.Combine(StubsDir, "Installer.exe"), Path.Combine(Folder, "setup.exe"))
+        File.WriteAllText(Path.Combine(Folder, "version.txt"), "2.0.0")
+        File.WriteAllText(Path.Combine(Folder, "args.txt"), SetupArgs)
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        Port = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+        l.Stop()
+        StartServer = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(StubsDir, "UpdateServer.exe") & """ " & Port & " """ & Folder & """") With {.UseShellExecute = False})
+        Threading.Thread.Sleep(1500)
+    End Function
+
+    Private Function UpdaterIni(Port As Integer, Mode As Integer) As String
+        Return "[Updater]" & vbLf & "Mode = " & Mode & vbLf & "[URLs]" & vbLf & "Update = http://127.0.0.1:" & Port & "/update" & vbLf
+    End Function
+
+    <Fact>
+    Public Sub AnUpdateIsDownloadedWithItsMd5ThenInstalledThroughTheHelper()
+        If Directory.Exists(UpdateDir) Then Directory.Delete(UpdateDir, True)
+        Dim Port As Integer
+        Using Server = StartServer(Port, "/verysilent /exitcode:0")
+            Try
+                Using run As New ProgramRun(Ini:=UpdaterIni(Port, 2)) 'download, don't install
+                    Dim UpdateIni = WaitForFile(Path.Combine(UpdateDir, "update.ini"))
+                    Assert.Contains("Version = ""2.0.0""", UpdateIni)
+                    Using md5 = Security.Cryptography.MD5.Create()
+                        Assert.Contains("Hash = """ & BitConverter.ToString(md5.ComputeHash(File.ReadAllBytes(Path.Combine(UpdateDir, "setup.exe")))).Replace("-", "").ToLower() & """", UpdateIni)
+                    End Using
+                End Using
+                'Installed at the next start: the program hands over to MultiscreenBlank2Config.exe /update and ends.
+                Using Install As New ProgramRun(Ini:=UpdaterIni(Port, 3), Wait:=False)
+                    Assert.True(Install.Process.WaitForExit(30000))
+                    'The stand-in installer leaves the version as it was: the program the helper starts again only tells of the update.
+                    File.WriteAllText(Install.IniFile, File.ReadAllText(Install.IniFile).Replace("Mode = 3", "Mode = 1"))
+                    Assert.Equal("/verysilent /exitcode:0", WaitForFile(Path.Combine(UpdateDir, "installer.log")).Split({vbLf}, StringSplitOptions.None)(0))
+                End Using
+            Finally
+                Server.Kill()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AServerThatCannotBeReachedIsReportedWithoutACrash()
+        If Directory.Exists(UpdateDir) Then Directory.Delete(UpdateDir, True)
+        Using run As New ProgramRun(Ini:=UpdaterIni(9, 1))
+            Threading.Thread.Sleep(5000)
+            Assert.False(run.Process.HasExited)
+            Assert.Contains("LastCheck", run.Quit())
+            Assert.False(File.Exists(Path.Combine(UpdateDir, "update.ini")))
+        End Using
+    End Sub
+End Class
