@@ -39,6 +39,8 @@ Public Class UpdateTests
                     'The stand-in installer leaves the version as it was: the program the helper starts again only tells of the update.
                     File.WriteAllText(Install.IniFile, File.ReadAllText(Install.IniFile).Replace("Mode = 3", "Mode = 1"))
                     Assert.Equal("/verysilent /exitcode:0", WaitForFile(Path.Combine(UpdateDir, "installer.log")).Split({vbLf}, StringSplitOptions.None)(0))
+                    Threading.Thread.Sleep(10000)
+                    RunMono(Install.Exe, "/quit") 'the program started again, or a new one that ends at once
                 End Using
             Finally
                 Server.Kill()
