@@ -856,6 +856,13 @@ Partial Public Class frmMirror
 
 #Region "Pause"
 
+    ''' <summary>
+    ''' A frozen mirror takes no new picture, so a changed option is shown by a repaint.
+    ''' </summary>
+    Private Sub MirrorOption_CheckedChanged(sender As Object, e As EventArgs) Handles mnuContextFitToAspectRatio.CheckedChanged, mnuContextEffectInvert.CheckedChanged, mnuContextEffectGrayscale.CheckedChanged, mnuContextEffectPixelize.CheckedChanged, mnuContextShowFPS.CheckedChanged, mnuContextShowCursor.CheckedChanged
+        Refresh()
+    End Sub
+
     Private Sub mnuContextFreeze_Click(sender As Object, e As EventArgs) Handles mnuContextFreeze.Click
         ' The Freeze item has no CheckOnClick, so Checked still holds the previous state here and
         ' its inverse is the new one.

@@ -280,6 +280,13 @@ Public Class frmScrap
     End Sub
 
     ''' <summary>
+    ''' The Opacity items, 100% to 10%, as their text says.
+    ''' </summary>
+    Private Sub OpacityItem_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem4.Click, ToolStripMenuItem5.Click, ToolStripMenuItem6.Click, ToolStripMenuItem7.Click, ToolStripMenuItem8.Click, ToolStripMenuItem9.Click
+        Me.Opacity = CInt(DirectCast(sender, ToolStripMenuItem).Text.TrimEnd("%"c)) / 100
+    End Sub
+
+    ''' <summary>
     ''' A negative delta (scrolling down) raises opacity. Each event changes it by 0.01 regardless
     ''' of delta size. The lower clamp of 0.1 keeps the panel from becoming fully invisible.
     ''' </summary>
