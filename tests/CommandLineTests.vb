@@ -55,6 +55,21 @@ Public Class CommandLineTests
     End Sub
 
     <Fact>
+    Public Sub TaggedScrapsFrozenPartsAndMirrorsAreClosedByTheirTags()
+        Using run As New ProgramRun()
+            For Each Line In {"/freeze id 1 tag f1", "/cover region 10,10,100,100 tag c1", "/cover region 20,20,100,100 tag c2",
+                              "/mirror region 0,0,200,100 tag m1", "/mirror region 0,0,300,150 tag m2", "/uncover tag c1", "/unmirror tag m1", "/unfreeze tag f1"}
+                run.Send(Line)
+            Next
+            Dim State = run.QuitState()
+            Assert.Equal(2, State.Count)
+            Assert.Equal("msb /cover region 20,20,100,100 tag c2", State(0))
+            Assert.StartsWith("msb /mirror region 0,0,300,150 to region ", State(1))
+            Assert.EndsWith(" tag m2", State(1))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TutorialAndResetSwitchesChangeTheSettings()
         Using run As New ProgramRun()
             run.Send("/enabletutorial")

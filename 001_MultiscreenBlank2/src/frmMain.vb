@@ -902,8 +902,8 @@ Partial Public Class frmMain
                 Else
                     ' With no destination, step back one so the option loop, which increments
                     ' before reading, reads again the token a valueless source took as its value.
-                    ' For example, "current tag x" reads "tag" again.
-                    InitialValue -= 1
+                    ' For example, "current tag x" reads "tag" again. A source with a value keeps it.
+                    If CommandType = "current" Or CommandType = "primary" Or CommandType = "all" Then InitialValue -= 1
                 End If
 
                 'Parse the other mirror options
