@@ -29,6 +29,25 @@ Public Class GroupTests
     End Sub
 
     <Fact>
+    Public Sub AScreenMovesIntoAGroupThatIsThenRenamed()
+        Const TwoNames As String = "[Groups]" & vbLf & "0 = Default" & vbLf & "1 = Work" & vbLf
+        Using run As New ProgramRun(Ini:=TwoNames)
+            run.Click(284, 194, 3)
+            MoveTo(run.Window, 284 + 100, 194 + 257) '"Group"
+            MoveTo(run.Window, 284 + 370, 194 + 261)
+            run.Click(284 + 363, 194 + 287) '"Work"
+            run.Click(141, 34, 3) 'the "Work" button
+            run.Click(141 + 100, 34 + 158) '"Rename group..."
+            run.Click(280, 168)
+            Keys("", "ctrl+a") 'the old name
+            Keys("Desk", "Return")
+            Dim ini = run.Quit()
+            Assert.Contains("1 = ""Desk""", ini)
+            Assert.Contains("0,0,1280,800 = 1", ini)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DeletingAGroupMovesItsScreensToTheFirst()
         Using run As New ProgramRun(Ini:=TwoGroups)
             run.Click(130, 30, 3) 'the "Work" button, beside "Default"
