@@ -145,13 +145,18 @@ Public Module Screens
         Return output
     End Function
 
+    'A window's X, Y, WIDTH and HEIGHT.
+    Private Function Geometry(Id As String) As Dictionary(Of String, Integer)
+        Return Xdotool("getwindowgeometry --shell " & Id).Split({ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries).Where(Function(l) l.Contains("=")).ToDictionary(Function(l) l.Split("="c)(0), Function(l) CInt(l.Split("="c)(1)))
+    End Function
+
     'The top-left corner of the largest window with that exact title, waiting for it to show.
     Public Function WaitForWindow(Title As String, Optional Owner As Process = Nothing) As Drawing.Point
         Dim watch = Stopwatch.StartNew()
         While watch.ElapsedMilliseconds < 30000 AndAlso Not (Owner IsNot Nothing AndAlso Owner.HasExited)
             Dim best As Drawing.Rectangle
             For Each id In Xdotool("search --onlyvisible --name ""^" & Title & "$""").Split({ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
-                Dim g = Xdotool("getwindowgeometry --shell " & id).Split({ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries).ToDictionary(Function(l) l.Split("="c)(0), Function(l) CInt(l.Split("="c)(1)))
+                Dim g = Geometry(id)
                 If g("WIDTH") * g("HEIGHT") > best.Width * best.Height Then best = New Drawing.Rectangle(g("X"), g("Y"), g("WIDTH"), g("HEIGHT"))
             Next
             If best.Width > 50 Then Threading.Thread.Sleep(3000) : Return best.Location
@@ -186,7 +191,7 @@ Public Module Screens
         Dim watch = Stopwatch.StartNew()
         While watch.ElapsedMilliseconds < 20000
             For Each id In Xdotool("search --onlyvisible --name ""^" & Title & "$""").Split({ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
-                If Xdotool("getwindowgeometry --shell " & id).Split({ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries).Any(Function(l) l.StartsWith("HEIGHT=") AndAlso CInt(l.Substring(7)) < 300) Then
+                If Geometry(id)("HEIGHT") < 300 Then
                     Threading.Thread.Sleep(500)
                     Xdotool("key --window " & id & " Return")
                     Threading.Thread.Sleep(1000)

@@ -1348,11 +1348,7 @@ Partial Public Class frmMain
 
     Private Sub LoadDimLevels()
         mnuMonitorContextDim.DropDownItems.Clear()
-        For Each Level As Double In DimLevels
-            Dim Item As New ToolStripMenuItem(CStr(Level * 100) & "%", DimLevelImage(Level, New Size(16, 16))) With {.Tag = Level}
-            AddHandler Item.Click, Sub(s, e) SetMonitorState(GetSelectedMonitors(), MonitorAction.PartialDim, Level, False)
-            mnuMonitorContextDim.DropDownItems.Add(Item)
-        Next
+        mnuMonitorContextDim.DropDownItems.AddRange(DimLevelItems(AddressOf GetSelectedMonitors))
     End Sub
 
     ''' <summary>
@@ -2112,7 +2108,7 @@ Partial Public Class frmMain
             Dim Monitor As MonitorIcon = m
             Dim Item As New ToolStripMenuItem(m.ResolveDisplayName()) With {.Checked = m.State <> MonitorState.Default}
             If Action = MonitorAction.PartialDim Then
-                Item.DropDownItems.AddRange(DimLevelItems({Monitor}))
+                Item.DropDownItems.AddRange(DimLevelItems(Function() {Monitor}))
             ElseIf Menu Is mnuAppContextMirrorScreen Then
                 AddHandler Item.Click, Sub(s, e) Call New frmMirror(Monitor).Show()
             Else
@@ -2122,8 +2118,11 @@ Partial Public Class frmMain
         Next
     End Sub
 
-    Private Function DimLevelItems(ByVal Monitors() As MonitorIcon) As ToolStripItem()
-        Return DimLevels.Select(Function(Level) New ToolStripMenuItem(CStr(Level * 100) & "%", DimLevelImage(Level, New Size(16, 16)), Sub(s, e) SetMonitorState(Monitors, MonitorAction.PartialDim, Level, False))).ToArray()
+    ''' <summary>
+    ''' One item per level of DimLevels, that dims the screens Monitors gives when it is clicked.
+    ''' </summary>
+    Private Function DimLevelItems(ByVal Monitors As Func(Of MonitorIcon())) As ToolStripItem()
+        Return DimLevels.Select(Function(Level) New ToolStripMenuItem(CStr(Level * 100) & "%", DimLevelImage(Level, New Size(16, 16)), Sub(s, e) SetMonitorState(Monitors(), MonitorAction.PartialDim, Level, False))).ToArray()
     End Function
 
     Private Sub mnuAppContextToggleScreen_DropDownOpening(sender As Object, e As EventArgs) Handles mnuAppContextToggleScreen.DropDownOpening
@@ -2152,7 +2151,7 @@ Partial Public Class frmMain
             Dim Monitors() As MonitorIcon = GroupMonitors(i)
             Dim Item As New ToolStripMenuItem(Groups(i).Name, GroupRectImage(i, New Size(16, 16)))
             If Menu Is mnuAppContextDimGroup Then
-                Item.DropDownItems.AddRange(DimLevelItems(Monitors))
+                Item.DropDownItems.AddRange(DimLevelItems(Function() Monitors))
             Else
                 AddHandler Item.Click, Sub(s, ev) SetMonitorState(Monitors, If(Menu Is mnuAppContextRevealGroup, MonitorAction.Reveal, MonitorAction.Blank), 1, False)
             End If
