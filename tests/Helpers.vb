@@ -137,6 +137,28 @@ Public Class ProgramRun
     End Sub
 End Class
 
+'A system tray (trayer) at the top right of the test display, in which the program's icon docks; start it before the program.
+Public Class Tray
+    Implements IDisposable
+    Private ReadOnly Panel As Process = Process.Start("trayer", "--edge top --align right --widthtype pixel --width 100 --height 24")
+    Public ReadOnly Icon As New Drawing.Point(1266, 12)
+
+    Public Sub New()
+        Threading.Thread.Sleep(1000)
+    End Sub
+
+    'Opens the icon's menu (whose top stands at the icon) and clicks the item at that height of the screen.
+    Public Sub MenuItem(Y As Integer)
+        ClickAt(Icon, 0, 0, 3)
+        Threading.Thread.Sleep(800)
+        ClickAt(New Drawing.Point(1090, Y), 0, 0)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Panel.Kill()
+    End Sub
+End Class
+
 Public Module Screens
     Private Function Xdotool(Args As String) As String
         Dim p = Process.Start(New ProcessStartInfo("xdotool", Args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})

@@ -47,6 +47,35 @@ Public Class MonitorTests
     End Sub
 
     <Fact>
+    Public Sub TheScreenMenuMirrorsItsScreen()
+        Using run As New ProgramRun()
+            ScreenMenu(run, 160) '"Mirror this screen"
+            Dim State = run.QuitState()
+            Assert.Single(State)
+            Assert.StartsWith("msb /mirror region 0,0,1280,800 to region ", State(0))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheScreenMenuFreezesItsScreen()
+        Using run As New ProgramRun()
+            ScreenMenu(run, 184) '"Freeze this screen": a scrap over the whole first screen, whose picture the export saves
+            Dim State = run.QuitState()
+            Assert.Single(State)
+            Assert.StartsWith("msb /cover region 0,0,1280,800 image ", State(0))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ABlankScreensMenuConvertsItToAScrap()
+        Using run As New ProgramRun(Args:="/blank id 1")
+            ClickAt(New Drawing.Point(1100, 700), 0, 0, 3) 'the blank screen's menu
+            ClickAt(New Drawing.Point(884, 677), 0, 0) '"Convert to Scrap"
+            Assert.Equal({"msb /cover region 0,0,1280,800 tag blankscreen0"}, run.QuitState())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheAllMenuBlanksAllButThePrimary()
         Using run As New ProgramRun()
             run.Click(25, 100, 3) 'beside the icons

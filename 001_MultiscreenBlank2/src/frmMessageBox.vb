@@ -375,7 +375,8 @@ Public Class frmMessageBox
         MyBase.WndProc(m)
     End Sub
 
-    Private Sub frmMessageBox_DpiChanged(sender As Object, e As DpiChangedEventArgs) Handles Me.DpiChanged
+    ' Not joined to Me.DpiChanged: Mono's Windows Forms has no such event, and the form could not be made there.
+    Private Sub frmMessageBox_DpiChanged(sender As Object, e As DpiChangedEventArgs)
     End Sub
 #End Region
 
