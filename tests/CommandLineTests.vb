@@ -70,6 +70,19 @@ Public Class CommandLineTests
     End Sub
 
     <Fact>
+    Public Sub NoRestoreSkipsTheStateSavedAtExitAndRestoreSavedBringsItBack()
+        Using run As New ProgramRun()
+            run.Send("/blank id 1")
+            run.Quit()
+            run.Start("/norestore")
+            Dim Inside As New Drawing.Point(run.Window.X + 500, run.Window.Y + 20) 'white in the main window
+            Assert.NotEqual(0, ScreenPixel(Inside.X, Inside.Y).R)
+            run.Send("/restoresaved")
+            Assert.Equal(0, ScreenPixel(Inside.X, Inside.Y).R)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TutorialAndResetSwitchesChangeTheSettings()
         Using run As New ProgramRun()
             run.Send("/enabletutorial")

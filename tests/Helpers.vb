@@ -77,6 +77,11 @@ Public Class ProgramRun
         Next
         If Accepted Then Ini = "[General]" & vbLf & "AcceptedEULAVersion = 1" & vbLf & "TutorialFinished = True" & vbLf & DefaultIni & Ini
         If Ini <> "" Then File.WriteAllText(IniFile, Ini)
+        Start(Args, Wait, Accepted)
+    End Sub
+
+    'Starts the program from its folder (again, after it ended).
+    Public Sub Start(Args As String, Optional Wait As Boolean = True, Optional Accepted As Boolean = True)
         'Mono's X11 set-up now and then fails at start (seen just after another program ended); a user would start it again.
         For Attempt As Integer = 1 To 3
             Dim psi As New ProcessStartInfo("mono", """" & Exe & """ " & Args) With {.UseShellExecute = False, .WorkingDirectory = Dir}

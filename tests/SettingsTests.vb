@@ -37,4 +37,57 @@ Public Class SettingsTests
             Assert.Contains("1 = 0,400,1280,400", File.ReadAllText(run.IniFile))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub BlankingAndUpdateSettingsAreInTheIniAfterOk()
+        Using run As New ProgramRun()
+            Dim Settings = OpenSettings(run)
+            ClickAt(Settings, 103, 20) '"Blanking"
+            ClickAt(Settings, 243, 93) 'the blanking duration
+            Keys("", "ctrl+a")
+            Keys("100", "Tab")
+            ClickAt(Settings, 46, 261) '"Aggressively check for monitor changes"
+            ClickAt(Settings, 345, 20) '"Updates"
+            ClickAt(Settings, 47, 141) '"Download automatically, prompt before installing"
+            ClickAt(Settings, 280, 466) 'OK
+            Dim Ini = File.ReadAllText(run.IniFile)
+            Assert.Contains("Duration = 100", Ini)
+            Assert.Contains("AggressiveMonitorCheck = True", Ini)
+            Assert.Contains("Mode = 2", Ini)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ANewShortcutIsATrayItemAfterApply()
+        Using tray As New Tray(), run As New ProgramRun(Ini:="[Updater]" & vbLf & "Mode = 0" & vbLf)
+            Dim Settings = OpenSettings(run)
+            ClickAt(Settings, 277, 20) '"Shortcuts"
+            ClickAt(Settings, 153, 209) 'the grid's new row
+            Keys("Blank first", "Tab")
+            Keys("/blank id 1", "Return")
+            ClickAt(Settings, 466, 466) 'Apply
+            ClickAt(Settings, 280, 466) 'OK
+            tray.MenuItem(254) 'the new item, below "Reveal all"
+            Assert.Equal({"msb /blank bounds 0,0,1280,800"}, run.QuitState())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub StartWithWindowsIsSetInTheRegistryAndUninstallTakesItOff()
+        'Mono keeps the registry in files.
+        Dim RunKey = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), ".mono", "registry", "CurrentUser", "software", "microsoft", "windows", "currentversion", "run", "values.xml")
+        Using run As New ProgramRun()
+            Dim Settings = OpenSettings(run)
+            ClickAt(Settings, 47, 85) '"Start with Windows"
+            ClickAt(Settings, 280, 466) 'OK
+            Dim Watch = Stopwatch.StartNew() 'Mono writes the registry's file a few seconds later
+            While Not File.ReadAllText(RunKey).Contains(run.Exe) AndAlso Watch.ElapsedMilliseconds < 15000
+                Threading.Thread.Sleep(500)
+            End While
+            Assert.Contains(run.Exe & "&quot; /minimized", File.ReadAllText(RunKey))
+            RunMono(run.Exe, "/uninstall")
+            Assert.True(run.Process.WaitForExit(20000), "the program did not end")
+            Assert.DoesNotContain(run.Exe, File.ReadAllText(RunKey))
+        End Using
+    End Sub
 End Class

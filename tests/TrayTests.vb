@@ -25,4 +25,18 @@ Public Class TrayTests
             Assert.Contains("PromptBeforeExiting = False", File.ReadAllText(run.IniFile))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub TheDebugMenuAfterDebugShowsTheDisplayChangeBannerWhichDismisses()
+        Using tray As New Tray(), run As New ProgramRun(Ini:=TrayIni, Args:="/debug")
+            ClickAt(tray.Icon, 0, 0, 3)
+            MoveTo(New Drawing.Point(1090, 46), 0, 0) '"Debug", below Restore
+            MoveTo(New Drawing.Point(1190, 46), 0, 0) 'its menu opens over this one
+            ClickAt(New Drawing.Point(1100, 70), 0, 0) '"Force Reload Notification"
+            Dim Banner As New Drawing.Point(run.Window.X + 524, run.Window.Y + 78)
+            Assert.Equal(192, ScreenPixel(Banner.X, Banner.Y).B)
+            run.Click(371, 75) 'its "Dismiss" link
+            Assert.Equal(255, ScreenPixel(Banner.X, Banner.Y).B)
+        End Using
+    End Sub
 End Class
