@@ -9,4 +9,28 @@ Public Class ButtonTests
             Assert.StartsWith("msb /cover region ", State(0))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub TheFreezePartButtonOpensAScrapOfTheDraggedRegion()
+        Using run As New ProgramRun()
+            run.Click(78 + 15, 336 + 15) 'the freeze part button: the screen, captured, fills it
+            WaitForWindow("frmSnip", run.Process)
+            Drag(400, 250, 600, 400)
+            Dim State = run.QuitState()
+            Assert.Single(State)
+            Assert.StartsWith("msb /cover region 400,250,200,150 image ", State(0))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheMirrorRegionButtonMirrorsTheSelectedRegion()
+        Using run As New ProgramRun()
+            run.Click(114 + 15, 336 + 15) 'the mirror region button
+            Dim Frame = WaitForWindow("Select Region...", run.Process)
+            ClickAt(Frame, 242, 134) 'its "Select Region" button, in the middle
+            Dim State = run.QuitState()
+            Assert.Single(State)
+            Assert.StartsWith("msb /mirror region 53,53,476,250 to region ", State(0))
+        End Using
+    End Sub
 End Class

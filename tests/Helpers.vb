@@ -230,6 +230,16 @@ Public Module Screens
         Throw New TimeoutException("No message " & Title)
     End Sub
 
+    'A drag with the left button between two points of the screen, as a user draws out a region.
+    Public Sub Drag(FromX As Integer, FromY As Integer, ToX As Integer, ToY As Integer)
+        Xdotool("mousemove " & FromX & " " & FromY & " mousedown 1")
+        Threading.Thread.Sleep(300)
+        Xdotool("mousemove " & (FromX + ToX) \ 2 & " " & (FromY + ToY) \ 2)
+        Threading.Thread.Sleep(300)
+        Xdotool("mousemove " & ToX & " " & ToY & " mouseup 1")
+        Threading.Thread.Sleep(1500)
+    End Sub
+
     'A click at a point of a window, as a user's.
     Public Sub ClickAt(Window As Drawing.Point, X As Integer, Y As Integer, Optional Button As Integer = 1)
         Xdotool("mousemove " & (Window.X + X) & " " & (Window.Y + Y))
