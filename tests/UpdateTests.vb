@@ -58,4 +58,24 @@ Public Class UpdateTests
             Assert.False(File.Exists(Path.Combine(UpdateDir, "update.ini")))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub AFailedInstallIsReportedInTheTrayWhoseItemsOpenTheUpdateAndFeedbackWindows()
+        Directory.CreateDirectory(UpdateDir)
+        File.WriteAllText(Path.Combine(UpdateDir, "update.ini"), "[Update]" & vbLf & "Version = ""2.0.0""" & vbLf & "Build = ""2""" & vbLf & "Filename = ""setup.exe""" & vbLf)
+        Try
+            'As the helper starts the program again after a failed installer.
+            Using tray As New Tray(), run As New ProgramRun(Ini:="[Updater]" & vbLf & "Mode = 0" & vbLf, Args:="/updatefailed")
+                ClickAt(tray.Icon, 0, 0, 3)
+                Assert.Equal(Drawing.Color.Red.ToArgb(), ScreenPixel(1200, 46).ToArgb()) 'the update item, red: the install failed
+                ClickAt(New Drawing.Point(1100, 46), 0, 0)
+                WaitForWindow("Update", run.Process)
+                tray.MenuItem(379) '"Send feedback"
+                WaitForWindow("Feedback", run.Process)
+                Assert.False(run.Process.HasExited)
+            End Using
+        Finally
+            Directory.Delete(UpdateDir, True)
+        End Try
+    End Sub
 End Class

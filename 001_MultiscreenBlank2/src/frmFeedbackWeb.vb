@@ -184,6 +184,8 @@ Public Class frmFeedbackWeb
         If wb.Url Is Nothing Then
             wb.Navigate("about:blank") ' This fixes some weird issue
         End If
+        ' Under Mono the WebBrowser has no engine and its Document stays Nothing: the window keeps its spinner.
+        If wb.Document Is Nothing Then Exit Sub
         wb.Document.OpenNew(True)
         wb.Document.Write(ReplaceCSSVars(My.Resources.FeedbackError))
 

@@ -164,6 +164,8 @@ Public Class frmUpdateWeb
     Private Sub ShowErrorPage()
         ' Document is Nothing until the control has navigated at least once.
         If wb.Url Is Nothing Then wb.Navigate("about:blank")
+        ' Under Mono the WebBrowser has no engine and its Document stays Nothing: the window keeps its spinner.
+        If wb.Document Is Nothing Then Exit Sub
         wb.Document.OpenNew(True)
         wb.Document.Write(ReplaceCSSVars(My.Resources.UpdateError))
         ' Call the handler directly so the spinner is hidden and the theme is applied to the
