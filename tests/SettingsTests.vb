@@ -39,6 +39,24 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub ACustomSplitGivesTheColumnsAsked()
+        Using run As New ProgramRun()
+            Dim Settings = OpenSettings(run)
+            ClickAt(Settings, 188, 20) '"Virtual Screens"
+            ClickAt(Settings, 311, 115) 'the display list
+            ClickAt(Settings, 223, 136) '"Display 0 : 0,0,1280,800"
+            ClickAt(Settings, 260, 276) 'its one screen
+            ClickAt(Settings, 249, 158) '"Custom Split"
+            WaitForWindow("Custom Split", run.Process)
+            Keys("3", "Tab") 'three regions across, one down
+            Keys("", "Return")
+            ClickAt(Settings, 448, 396) 'Save
+            ClickAt(Settings, 280, 466) 'OK
+            Assert.Contains("0 = 0,0,426,800" & vbLf & "1 = 426,0,426,800" & vbLf & "2 = 852,0,428,800", File.ReadAllText(run.IniFile).Replace(vbCr, ""))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub BlankingAndUpdateSettingsAreInTheIniAfterOk()
         Using run As New ProgramRun()
             Dim Settings = OpenSettings(run)
