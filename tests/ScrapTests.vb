@@ -7,6 +7,9 @@ Public Class ScrapTests
             g.Clear(Drawing.Color.Lime)
             Bmp.Save(Image, Drawing.Imaging.ImageFormat.Png)
         End Using
+        'Mono's file dialog keeps its size and the names typed in it from one run to the next; a new user's has neither.
+        Dim DialogMemory = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), ".mono", "mwf_config")
+        If File.Exists(DialogMemory) Then File.Delete(DialogMemory)
         Using run As New ProgramRun(Args:="/cover region 100,100,60,40 color red")
             Dim Menu As New Drawing.Point(155, 135) 'the scrap's menu opens below it from here
             ClickAt(Menu, 0, 0, 3)

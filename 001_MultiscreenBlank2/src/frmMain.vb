@@ -115,6 +115,11 @@ Partial Public Class frmMain
         End If
     End Sub
 
+    Private Sub frmMain_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        ' The tray icon goes with the program; under Mono one left to the finalizer fails, and the process may not end.
+        tray.Visible = False
+    End Sub
+
     Public Sub CloseApp(ByVal Forced As Boolean)
         If Forced Then
             ActuallyQuit = True
