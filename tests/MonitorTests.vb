@@ -67,6 +67,15 @@ Public Class MonitorTests
     End Sub
 
     <Fact>
+    Public Sub TheScreenMenuCopiesACommandLineForItsScreen()
+        Using run As New ProgramRun()
+            ScreenMenu(run, 281) '"Copy command line"
+            Dim Clip = Process.Start(New ProcessStartInfo("xclip", "-o -selection clipboard") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Assert.Equal("multiscreenblank2 /toggle id 1", Clip.StandardOutput.ReadToEnd())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ABlankScreensMenuConvertsItToAScrap()
         Using run As New ProgramRun(Args:="/blank id 1")
             ClickAt(New Drawing.Point(1100, 700), 0, 0, 3) 'the blank screen's menu

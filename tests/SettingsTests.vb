@@ -21,6 +21,21 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub TheDarkThemeTurnsTheMainWindowDarkAfterApply()
+        Using run As New ProgramRun()
+            Dim Inside As New Drawing.Point(run.Window.X + 10, run.Window.Y + 20) 'white in the main window, beside the settings
+            Assert.NotEqual(0, ScreenPixel(Inside.X, Inside.Y).R)
+            Dim Settings = OpenSettings(run)
+            ClickAt(Settings, 328, 293) 'the theme list
+            ClickAt(Settings, 223, 346) '"Dark"
+            ClickAt(Settings, 466, 466) 'Apply
+            Assert.Equal(0, ScreenPixel(Inside.X, Inside.Y).R)
+            ClickAt(Settings, 280, 466) 'OK
+            Assert.Contains("Theme = ""dark""", run.Quit())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ASplitDisplayShowsAsTwoScreensAfterApply()
         Using run As New ProgramRun()
             Dim Settings = OpenSettings(run)
