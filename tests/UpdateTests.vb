@@ -49,6 +49,27 @@ Public Class UpdateTests
     End Sub
 
     <Fact>
+    Public Sub CheckNowInTheSettingsFindsTheUpdate()
+        Dim Port As Integer
+        Using Server = StartServer(Port, "/verysilent")
+            Try
+                'Checked today already, so only the button checks.
+                Dim Ini = "[Updater]" & vbLf & "Mode = 1" & vbLf & "LastCheck = """ & Date.Today.ToString("MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture) & """" & vbLf &
+                    "[URLs]" & vbLf & "Update = http://127.0.0.1:" & Port & "/update" & vbLf
+                Using run As New ProgramRun(Ini:=Ini)
+                    run.Click(21, 351) 'the settings button
+                    Dim Settings = WaitForWindow("Settings")
+                    ClickAt(Settings, 345, 20) '"Updates"
+                    ClickAt(Settings, 382, 349) '"Check for Updates"
+                    WaitForWindow("Ready to download", run.Process) 'the main window's update link
+                End Using
+            Finally
+                Server.Kill()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AServerThatCannotBeReachedIsReportedWithoutACrash()
         If Directory.Exists(UpdateDir) Then Directory.Delete(UpdateDir, True)
         Using run As New ProgramRun(Ini:=UpdaterIni(9, 1))
