@@ -34,6 +34,28 @@ Public Class ScrapTests
     End Sub
 
     <Fact>
+    Public Sub AScrapTakesExactBoundsAndAPositionAndItsCloneKeepsThem()
+        Using run As New ProgramRun(Args:="/cover region 100,100,60,40 color red")
+            Dim Menu As New Drawing.Point(155, 135)
+            ClickAt(Menu, 0, 0, 3)
+            ClickAt(Menu, 100, 317) '"Set exact bounds..."
+            Dim Box = WaitForWindow("Set Exact Bounds", run.Process)
+            ClickAt(Box, 181, 90) 'its text
+            Keys("", "ctrl+a")
+            Keys("700,80,60,40", "Return")
+            Menu = New Drawing.Point(755, 115)
+            ClickAt(Menu, 0, 0, 3)
+            MoveTo(Menu, 100, 222) '"Position"
+            MoveTo(Menu, 285, 222)
+            ClickAt(Menu, 323, 246) '"Normal"
+            ClickAt(Menu, 0, 0, 3)
+            ClickAt(Menu, 60, 14) '"Clone"
+            Dim Line = "msb /cover region 700,80,60,40 color #FF0000 position normal"
+            Assert.Equal({Line, Line}, run.QuitState())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AMirrorsMenuSetsItsOptionsAndBlanksItsSource()
         Using run As New ProgramRun(Args:="/mirror id 2 to region 20,20,320,200 tag m1")
             Dim Menu As New Drawing.Point(100, 100) 'a point of the mirror window
