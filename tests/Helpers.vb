@@ -46,6 +46,23 @@ Module Helpers
         Next
     End Sub
 
+    'Whether a program of that path runs (mono's command line names it), waiting up to Ms for it to start, or with Ending, to end.
+    Public Function ProgramRuns(exe As String, Ms As Integer, Optional Ending As Boolean = False) As Boolean
+        Dim watch = Stopwatch.StartNew()
+        Do
+            ProgramRuns = Directory.GetDirectories("/proc").Any(Function(d)
+                                                                     Try
+                                                                         Dim Words = File.ReadAllText(Path.Combine(d, "cmdline")).Split(ChrW(0))
+                                                                         Return Words.Length > 1 AndAlso Words(1) = exe
+                                                                     Catch ex As Exception
+                                                                         Return False
+                                                                     End Try
+                                                                 End Function)
+            If ProgramRuns <> Ending OrElse watch.ElapsedMilliseconds > Ms Then Exit Function
+            Threading.Thread.Sleep(500)
+        Loop
+    End Function
+
     'Waits up to a few seconds for a file that another process writes.
     Public Function WaitForFile(file As String) As String
         Dim watch = Stopwatch.StartNew()

@@ -5,6 +5,16 @@ Public Class SettingsTests
         Return WaitForWindow("Settings")
     End Function
 
+    'The settings at their Virtual Screens tab, with the first display's one screen selected.
+    Private Function SelectTheFirstDisplaysScreen(run As ProgramRun) As Drawing.Point
+        Dim Settings = OpenSettings(run)
+        ClickAt(Settings, 188, 20) '"Virtual Screens"
+        ClickAt(Settings, 311, 115) 'the display list
+        ClickAt(Settings, 223, 136) '"Display 0 : 0,0,1280,800"
+        ClickAt(Settings, 260, 276) 'its one screen
+        Return Settings
+    End Function
+
     <Fact>
     Public Sub AGeneralSettingIsInTheIniAfterApplyAndReadsBack()
         Using run As New ProgramRun()
@@ -38,11 +48,7 @@ Public Class SettingsTests
     <Fact>
     Public Sub ASplitDisplayShowsAsTwoScreensAfterApply()
         Using run As New ProgramRun()
-            Dim Settings = OpenSettings(run)
-            ClickAt(Settings, 188, 20) '"Virtual Screens"
-            ClickAt(Settings, 311, 115) 'the display list
-            ClickAt(Settings, 223, 136) '"Display 0 : 0,0,1280,800"
-            ClickAt(Settings, 260, 276) 'its one screen
+            Dim Settings = SelectTheFirstDisplaysScreen(run)
             ClickAt(Settings, 75, 158) '"Horiz Split"
             ClickAt(Settings, 448, 396) 'Save
             ClickAt(Settings, 466, 466) 'Apply
@@ -56,11 +62,7 @@ Public Class SettingsTests
     <Fact>
     Public Sub ACustomSplitGivesTheColumnsAsked()
         Using run As New ProgramRun()
-            Dim Settings = OpenSettings(run)
-            ClickAt(Settings, 188, 20) '"Virtual Screens"
-            ClickAt(Settings, 311, 115) 'the display list
-            ClickAt(Settings, 223, 136) '"Display 0 : 0,0,1280,800"
-            ClickAt(Settings, 260, 276) 'its one screen
+            Dim Settings = SelectTheFirstDisplaysScreen(run)
             ClickAt(Settings, 249, 158) '"Custom Split"
             WaitForWindow("Custom Split", run.Process)
             Keys("3", "Tab") 'three regions across, one down
