@@ -1,6 +1,16 @@
 'Updates against the stand-in update server on this machine, and the helper that installs them.
 Public Class UpdateTests
+    Implements IDisposable
+    'Where the program keeps a downloaded update, the same for every copy of it: one left behind makes the next programs offer it.
     Private ReadOnly UpdateDir As String = Path.Combine(Path.GetTempPath(), "MultiscreenBlank", "Update")
+
+    Public Sub New()
+        Dispose()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Directory.Exists(UpdateDir) Then Directory.Delete(UpdateDir, True)
+    End Sub
 
     'The stand-in server on a free port, offering version 2.0.0 (the program is 1.0.0) with the stand-in installer.
     Private Function StartServer(ByRef Port As Integer, SetupArgs As String) As Process
@@ -22,7 +32,6 @@ Public Class UpdateTests
 
     <Fact>
     Public Sub AnUpdateIsDownloadedWithItsMd5ThenInstalledThroughTheHelper()
-        If Directory.Exists(UpdateDir) Then Directory.Delete(UpdateDir, True)
         Dim Port As Integer
         Using Server = StartServer(Port, "/verysilent /exitcode:0")
             Try
@@ -74,7 +83,6 @@ Public Class UpdateTests
 
     <Fact>
     Public Sub AServerThatCannotBeReachedIsReportedWithoutACrash()
-        If Directory.Exists(UpdateDir) Then Directory.Delete(UpdateDir, True)
         Using run As New ProgramRun(Ini:=UpdaterIni(9, 1))
             Threading.Thread.Sleep(5000)
             Assert.False(run.Process.HasExited)
@@ -87,19 +95,15 @@ Public Class UpdateTests
     Public Sub AFailedInstallIsReportedInTheTrayWhoseItemsOpenTheUpdateAndFeedbackWindows()
         Directory.CreateDirectory(UpdateDir)
         File.WriteAllText(Path.Combine(UpdateDir, "update.ini"), "[Update]" & vbLf & "Version = ""2.0.0""" & vbLf & "Build = ""2""" & vbLf & "Filename = ""setup.exe""" & vbLf)
-        Try
-            'As the helper starts the program again after a failed installer.
-            Using tray As New Tray(), run As New ProgramRun(Ini:="[Updater]" & vbLf & "Mode = 0" & vbLf, Args:="/updatefailed")
-                ClickAt(tray.Icon, 0, 0, 3)
-                Assert.Equal(Drawing.Color.Red.ToArgb(), ScreenPixel(1200, 46).ToArgb()) 'the update item, red: the install failed
-                ClickAt(New Drawing.Point(1100, 46), 0, 0)
-                WaitForWindow("Update", run.Process)
-                tray.MenuItem(379) '"Send feedback"
-                WaitForWindow("Feedback", run.Process)
-                Assert.False(run.Process.HasExited)
-            End Using
-        Finally
-            Directory.Delete(UpdateDir, True)
-        End Try
+        'As the helper starts the program again after a failed installer.
+        Using tray As New Tray(), run As New ProgramRun(Ini:="[Updater]" & vbLf & "Mode = 0" & vbLf, Args:="/updatefailed")
+            ClickAt(tray.Icon, 0, 0, 3)
+            Assert.Equal(Drawing.Color.Red.ToArgb(), ScreenPixel(1200, 46).ToArgb()) 'the update item, red: the install failed
+            ClickAt(New Drawing.Point(1100, 46), 0, 0)
+            WaitForWindow("Update", run.Process)
+            tray.MenuItem(379) '"Send feedback"
+            WaitForWindow("Feedback", run.Process)
+            Assert.False(run.Process.HasExited)
+        End Using
     End Sub
 End Class
