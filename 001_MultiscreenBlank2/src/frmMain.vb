@@ -1450,11 +1450,18 @@ Partial Public Class frmMain
     End Function
 
     ''' <summary>
+    ''' How much smaller than the desktop its picture in pnlMonitors is.
+    ''' </summary>
+    Private Function MonitorScale() As Double
+        Return Math.Min(pnlMonitors.ClientSize.Width / VirtualDesktopBounds.Width, pnlMonitors.ClientSize.Height / VirtualDesktopBounds.Height)
+    End Function
+
+    ''' <summary>
     ''' Places each icon where its screen lies on the desktop, scaled to pnlMonitors.
     ''' </summary>
     Private Sub PositionMonitorControls()
         If VirtualDesktopBounds.Width = 0 Or VirtualDesktopBounds.Height = 0 Then Exit Sub
-        Dim Scale As Double = Math.Min(pnlMonitors.ClientSize.Width / VirtualDesktopBounds.Width, pnlMonitors.ClientSize.Height / VirtualDesktopBounds.Height)
+        Dim Scale As Double = MonitorScale()
         For Each m As MonitorIcon In pnlMonitors.Controls
             Dim b As Rectangle = m.PhysicalBounds
             m.SetBounds((b.X - VirtualDesktopBounds.X) * Scale, (b.Y - VirtualDesktopBounds.Y) * Scale, b.Width * Scale, b.Height * Scale)
@@ -1870,6 +1877,13 @@ Partial Public Class frmMain
     Private ContextMonitor As MonitorIcon
     Private ContextGroup As Integer
 
+    ''' <summary>
+    ''' The number that "id N" gives the screen under the menu on a command line.
+    ''' </summary>
+    Private Function ContextMonitorId() As Integer
+        Return pnlMonitors.Controls.IndexOf(ContextMonitor) + 1
+    End Function
+
     Private Sub mnuMonitorContext_Opening(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles mnuMonitorContext.Opening
         ContextMonitor = TryCast(mnuMonitorContext.SourceControl, MonitorIcon)
         If ContextMonitor Is Nothing Then e.Cancel = True : Exit Sub
@@ -1923,7 +1937,7 @@ Partial Public Class frmMain
     ''' Each command line that names this screen, copied to the clipboard when clicked.
     ''' </summary>
     Private Sub mnuMonitorContextCopyCommandLine_DropDownOpening(sender As Object, e As EventArgs) Handles mnuMonitorContextCopyCommandLine.DropDownOpening
-        Dim Id As String = CStr(pnlMonitors.Controls.IndexOf(ContextMonitor) + 1)
+        Dim Id As String = CStr(ContextMonitorId())
         Dim Lines As New List(Of String)
         For Each Action As String In {"/blank", "/reveal", "/toggle"}
             Lines.Add(Action & " id " & Id)
@@ -1934,7 +1948,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub mnuMonitorContextCopyCommandLine_Click(sender As Object, e As EventArgs) Handles mnuMonitorContextCopyCommandLine.Click
-        CopyCommandLine("/toggle id " & (pnlMonitors.Controls.IndexOf(ContextMonitor) + 1))
+        CopyCommandLine("/toggle id " & ContextMonitorId())
     End Sub
 
     Private Sub FillCommandLineMenu(ByVal Menu As ToolStripMenuItem, ByVal Lines As IEnumerable(Of String))
@@ -1968,7 +1982,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub mnuMonitorContextFreeze_Click(sender As Object, e As EventArgs) Handles mnuMonitorContextFreeze.Click
-        RunCommandLine("/freeze id " & (pnlMonitors.Controls.IndexOf(ContextMonitor) + 1))
+        RunCommandLine("/freeze id " & ContextMonitorId())
     End Sub
 
     Private Sub mnuMonitorContextGroup_DropDownOpening(sender As Object, e As EventArgs) Handles mnuMonitorContextGroup.DropDownOpening
@@ -2026,7 +2040,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub pnlMonitors_Paint(sender As Object, e As PaintEventArgs) Handles pnlMonitors.Paint
         If PhysicalScreens Is Nothing OrElse VirtualDesktopBounds.Width = 0 Then Exit Sub
-        Dim Scale As Double = Math.Min(pnlMonitors.ClientSize.Width / VirtualDesktopBounds.Width, pnlMonitors.ClientSize.Height / VirtualDesktopBounds.Height)
+        Dim Scale As Double = MonitorScale()
         Using p As New Pen(If(IsDarkTheme, Color.Gray, Color.DarkGray)) With {.DashStyle = Drawing2D.DashStyle.Dot}
             For Each b As Rectangle In PhysicalScreens
                 e.Graphics.DrawRectangle(p, CInt((b.X - VirtualDesktopBounds.X) * Scale), CInt((b.Y - VirtualDesktopBounds.Y) * Scale), CInt(b.Width * Scale) - 1, CInt(b.Height * Scale) - 1)
