@@ -134,6 +134,12 @@ Public Class ProgramRun
         ClickAt(Window, X, Y, Button)
     End Sub
 
+    'Opens the settings dialog with the main window's settings button; returns where it stands.
+    Public Function OpenSettings() As Drawing.Point
+        Click(21, 351)
+        Return WaitForWindow("Settings")
+    End Function
+
     'Hands a command line to the running program, as a second start does.
     Public Sub Send(Args As String)
         RunMono(Exe, Args)

@@ -1,13 +1,8 @@
 'The settings dialog, opened from the main window's settings button.
 Public Class SettingsTests
-    Private Function OpenSettings(run As ProgramRun) As Drawing.Point
-        run.Click(21, 351) 'the settings button
-        Return WaitForWindow("Settings")
-    End Function
-
     'The settings at their Virtual Screens tab, with the first display's one screen selected.
     Private Function SelectTheFirstDisplaysScreen(run As ProgramRun) As Drawing.Point
-        Dim Settings = OpenSettings(run)
+        Dim Settings = run.OpenSettings()
         ClickAt(Settings, 188, 20) '"Virtual Screens"
         ClickAt(Settings, 311, 115) 'the display list
         ClickAt(Settings, 223, 136) '"Display 0 : 0,0,1280,800"
@@ -18,12 +13,12 @@ Public Class SettingsTests
     <Fact>
     Public Sub AGeneralSettingIsInTheIniAfterApplyAndReadsBack()
         Using run As New ProgramRun()
-            Dim Settings = OpenSettings(run)
+            Dim Settings = run.OpenSettings()
             ClickAt(Settings, 47, 113) '"Warn before exiting if a screen is blank"
             ClickAt(Settings, 466, 466) 'Apply
             Assert.Contains("PromptBeforeExiting = False", File.ReadAllText(run.IniFile))
             ClickAt(Settings, 373, 466) 'Cancel
-            Settings = OpenSettings(run)
+            Settings = run.OpenSettings()
             ClickAt(Settings, 47, 113) 'ticked again: it read back as not ticked
             ClickAt(Settings, 280, 466) 'OK
             Assert.Contains("PromptBeforeExiting = True", File.ReadAllText(run.IniFile))
@@ -35,7 +30,7 @@ Public Class SettingsTests
         Using run As New ProgramRun()
             Dim Inside As New Drawing.Point(run.Window.X + 10, run.Window.Y + 20) 'white in the main window, beside the settings
             Assert.NotEqual(0, ScreenPixel(Inside.X, Inside.Y).R)
-            Dim Settings = OpenSettings(run)
+            Dim Settings = run.OpenSettings()
             ClickAt(Settings, 328, 293) 'the theme list
             ClickAt(Settings, 223, 346) '"Dark"
             ClickAt(Settings, 466, 466) 'Apply
@@ -76,7 +71,7 @@ Public Class SettingsTests
     <Fact>
     Public Sub BlankingAndUpdateSettingsAreInTheIniAfterOk()
         Using run As New ProgramRun()
-            Dim Settings = OpenSettings(run)
+            Dim Settings = run.OpenSettings()
             ClickAt(Settings, 103, 20) '"Blanking"
             ClickAt(Settings, 243, 93) 'the blanking duration
             Keys("", "ctrl+a")
@@ -95,7 +90,7 @@ Public Class SettingsTests
     <Fact>
     Public Sub ANewShortcutIsATrayItemAfterApply()
         Using tray As New Tray(), run As New ProgramRun(Ini:="[Updater]" & vbLf & "Mode = 0" & vbLf)
-            Dim Settings = OpenSettings(run)
+            Dim Settings = run.OpenSettings()
             ClickAt(Settings, 277, 20) '"Shortcuts"
             ClickAt(Settings, 153, 209) 'the grid's new row
             Keys("Blank first", "Tab")
@@ -112,7 +107,7 @@ Public Class SettingsTests
         'Mono keeps the registry in files.
         Dim RunKey = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), ".mono", "registry", "CurrentUser", "software", "microsoft", "windows", "currentversion", "run", "values.xml")
         Using run As New ProgramRun()
-            Dim Settings = OpenSettings(run)
+            Dim Settings = run.OpenSettings()
             ClickAt(Settings, 47, 85) '"Start with Windows"
             ClickAt(Settings, 280, 466) 'OK
             Dim Watch = Stopwatch.StartNew() 'Mono writes the registry's file a few seconds later

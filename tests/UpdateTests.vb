@@ -9,20 +9,24 @@ Public Class UpdateTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        If Server IsNot Nothing AndAlso Not Server.HasExited Then Server.Kill()
         If Directory.Exists(UpdateDir) Then Directory.Delete(UpdateDir, True)
     End Sub
 
-    'The stand-in server on a free port, offering version 2.0.0 (the program is 1.0.0) with the stand-in installer.
-    Private Function StartServer(ByRef Port As Integer, SetupArgs As String) As Process
+    'The stand-in update server of a test, ended with it.
+    Private Server As Process
+
+    'Starts the stand-in server on a free port, offering version 2.0.0 (the program is 1.0.0) with the stand-in installer; returns the port.
+    Private Function StartServer(SetupArgs As String) As Integer
         Dim Folder = NewTempDir()
         File.Copy(Path.Combine(StubsDir, "Installer.exe"), Path.Combine(Folder, "setup.exe"))
         File.WriteAllText(Path.Combine(Folder, "version.txt"), "2.0.0")
         File.WriteAllText(Path.Combine(Folder, "args.txt"), SetupArgs)
         Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         l.Start()
-        Port = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+        StartServer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
         l.Stop()
-        StartServer = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(StubsDir, "UpdateServer.exe") & """ " & Port & " """ & Folder & """") With {.UseShellExecute = False})
+        Server = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(StubsDir, "UpdateServer.exe") & """ " & StartServer & " """ & Folder & """") With {.UseShellExecute = False})
         Threading.Thread.Sleep(1500)
     End Function
 
@@ -32,52 +36,39 @@ Public Class UpdateTests
 
     <Fact>
     Public Sub AnUpdateIsDownloadedWithItsMd5ThenInstalledThroughTheHelper()
-        Dim Port As Integer
-        Using Server = StartServer(Port, "/verysilent /exitcode:0")
-            Try
-                Using run As New ProgramRun(Ini:=UpdaterIni(Port, 2)) 'download, don't install
-                    Dim UpdateIni = WaitForFile(Path.Combine(UpdateDir, "update.ini"))
-                    Assert.Contains("Version = ""2.0.0""", UpdateIni)
-                    Using md5 = Security.Cryptography.MD5.Create()
-                        Assert.Contains("Hash = """ & BitConverter.ToString(md5.ComputeHash(File.ReadAllBytes(Path.Combine(UpdateDir, "setup.exe")))).Replace("-", "").ToLower() & """", UpdateIni)
-                    End Using
-                End Using
-                'Installed at the next start: the program hands over to MultiscreenBlank2Config.exe /update and ends.
-                Using Install As New ProgramRun(Ini:=UpdaterIni(Port, 3), Wait:=False)
-                    Assert.True(Install.Process.WaitForExit(30000))
-                    'The stand-in installer leaves the version as it was: the program the helper starts again only tells of the update.
-                    File.WriteAllText(Install.IniFile, File.ReadAllText(Install.IniFile).Replace("Mode = 3", "Mode = 1"))
-                    Assert.Equal("/verysilent /exitcode:0", WaitForFile(Path.Combine(UpdateDir, "installer.log")).Split({vbLf}, StringSplitOptions.None)(0))
-                    'The program the helper starts again (now and then Mono cannot open the display for it, and it ends at once).
-                    If ProgramRuns(Install.Exe, 30000) AndAlso ProgramRuns(Install.Exe, 10000, Ending:=True) Then
-                        RunMono(Install.Exe, "/quit")
-                        Assert.False(ProgramRuns(Install.Exe, 20000, Ending:=True), "the program started again did not end")
-                    End If
-                End Using
-            Finally
-                Server.Kill()
-            End Try
+        Dim Port = StartServer("/verysilent /exitcode:0")
+        Using run As New ProgramRun(Ini:=UpdaterIni(Port, 2)) 'download, don't install
+            Dim UpdateIni = WaitForFile(Path.Combine(UpdateDir, "update.ini"))
+            Assert.Contains("Version = ""2.0.0""", UpdateIni)
+            Using md5 = Security.Cryptography.MD5.Create()
+                Assert.Contains("Hash = """ & BitConverter.ToString(md5.ComputeHash(File.ReadAllBytes(Path.Combine(UpdateDir, "setup.exe")))).Replace("-", "").ToLower() & """", UpdateIni)
+            End Using
+        End Using
+        'Installed at the next start: the program hands over to MultiscreenBlank2Config.exe /update and ends.
+        Using Install As New ProgramRun(Ini:=UpdaterIni(Port, 3), Wait:=False)
+            Assert.True(Install.Process.WaitForExit(30000))
+            'The stand-in installer leaves the version as it was: the program the helper starts again only tells of the update.
+            File.WriteAllText(Install.IniFile, File.ReadAllText(Install.IniFile).Replace("Mode = 3", "Mode = 1"))
+            Assert.Equal("/verysilent /exitcode:0", WaitForFile(Path.Combine(UpdateDir, "installer.log")).Split({vbLf}, StringSplitOptions.None)(0))
+            'The program the helper starts again (now and then Mono cannot open the display for it, and it ends at once).
+            If ProgramRuns(Install.Exe, 30000) AndAlso ProgramRuns(Install.Exe, 10000, Ending:=True) Then
+                RunMono(Install.Exe, "/quit")
+                Assert.False(ProgramRuns(Install.Exe, 20000, Ending:=True), "the program started again did not end")
+            End If
         End Using
     End Sub
 
     <Fact>
     Public Sub CheckNowInTheSettingsFindsTheUpdate()
-        Dim Port As Integer
-        Using Server = StartServer(Port, "/verysilent")
-            Try
-                'Checked today already, so only the button checks.
-                Dim Ini = "[Updater]" & vbLf & "Mode = 1" & vbLf & "LastCheck = """ & Date.Today.ToString("MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture) & """" & vbLf &
-                    "[URLs]" & vbLf & "Update = http://127.0.0.1:" & Port & "/update" & vbLf
-                Using run As New ProgramRun(Ini:=Ini)
-                    run.Click(21, 351) 'the settings button
-                    Dim Settings = WaitForWindow("Settings")
-                    ClickAt(Settings, 345, 20) '"Updates"
-                    ClickAt(Settings, 382, 349) '"Check for Updates"
-                    WaitForWindow("Ready to download", run.Process) 'the main window's update link
-                End Using
-            Finally
-                Server.Kill()
-            End Try
+        Dim Port = StartServer("/verysilent")
+        'Checked today already, so only the button checks.
+        Dim Ini = "[Updater]" & vbLf & "Mode = 1" & vbLf & "LastCheck = """ & Date.Today.ToString("MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture) & """" & vbLf &
+            "[URLs]" & vbLf & "Update = http://127.0.0.1:" & Port & "/update" & vbLf
+        Using run As New ProgramRun(Ini:=Ini)
+            Dim Settings = run.OpenSettings()
+            ClickAt(Settings, 345, 20) '"Updates"
+            ClickAt(Settings, 382, 349) '"Check for Updates"
+            WaitForWindow("Ready to download", run.Process) 'the main window's update link
         End Using
     End Sub
 
