@@ -10,17 +10,20 @@ Public Class ConfigHelperTests
 
     <Fact>
     Public Sub RestartWaitsForTheProcessOrTheDelayThenStartsTheProgram()
-        Dim dir = HelperDir()
-        Dim sleeper = Process.Start(New ProcessStartInfo("sleep", "3") With {.UseShellExecute = False})
-        Assert.Equal(0, RunMono(Path.Combine(dir, "MultiscreenBlank2Config.exe"), "/restart:p" & sleeper.Id))
-        Assert.True(sleeper.HasExited)
-        WaitForFile(Path.Combine(dir, "installer.log"))
+        Using run As New ProgramRun()
+            Dim helper = Path.Combine(run.Dir, "MultiscreenBlank2Config.exe")
+            Dim waiting = Process.Start(New ProcessStartInfo("mono", """" & helper & """ /restart:p" & run.Process.Id) With {.UseShellExecute = False, .WorkingDirectory = run.Dir})
+            Threading.Thread.Sleep(3000)
+            Assert.False(waiting.HasExited, "the helper did not wait for the program")
+            run.Quit()
+            Assert.True(waiting.WaitForExit(20000))
+            run.ShowsAgainAndQuits()
 
-        File.Delete(Path.Combine(dir, "installer.log"))
-        Dim watch = Stopwatch.StartNew()
-        RunMono(Path.Combine(dir, "MultiscreenBlank2Config.exe"), "/restart:1500")
-        Assert.True(watch.ElapsedMilliseconds >= 1500)
-        WaitForFile(Path.Combine(dir, "installer.log"))
+            Dim watch = Stopwatch.StartNew()
+            RunMono(helper, "/restart:1500")
+            Assert.True(watch.ElapsedMilliseconds >= 1500)
+            run.ShowsAgainAndQuits()
+        End Using
     End Sub
 
     <Fact>
@@ -67,9 +70,13 @@ Public Class ConfigHelperTests
     <Fact>
     Public Sub AFailingSwitchEndsInTheHelpersMessage()
         Dim dir = HelperDir()
-        Dim windir = NewTempDir()
-        Dim env As New Dictionary(Of String, String) From {{"windir", windir}}
-        'No ngen.exe under %windir%: the helper reports the error and ends.
-        Assert.Equal(0, RunMono(Path.Combine(dir, "MultiscreenBlank2Config.exe"), "/optimize:MultiscreenBlank2.exe", "Multiscreen Blank Installer", env))
+        Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(dir, "MultiscreenBlank2Config.exe") & """ /optimize:MultiscreenBlank2.exe") With {.UseShellExecute = False, .WorkingDirectory = dir}
+        psi.EnvironmentVariables("MONO_IOMAP") = "all"
+        psi.EnvironmentVariables("windir") = NewTempDir()
+        'No ngen.exe under %windir%: the helper shows its error message (over its splash, of the same title) and ends once it is answered.
+        Dim helper = Process.Start(psi)
+        Assert.False(helper.WaitForExit(8000), "the helper ended without its message")
+        PressReturnOn("Multiscreen Blank Installer")
+        Assert.True(helper.WaitForExit(10000), "the helper's message was not answered")
     End Sub
 End Class

@@ -99,18 +99,10 @@ Public Class ProgramRun
 
     'Starts the program from its folder (again, after it ended).
     Public Sub Start(Args As String, Optional Wait As Boolean = True, Optional Accepted As Boolean = True)
-        'Mono's X11 set-up now and then fails at start (seen just after another program ended); a user would start it again.
-        For Attempt As Integer = 1 To 3
-            Dim psi As New ProcessStartInfo("mono", """" & Exe & """ " & Args) With {.UseShellExecute = False, .WorkingDirectory = Dir}
-            psi.EnvironmentVariables("MONO_IOMAP") = "all"
-            Process = Process.Start(psi)
-            If Not Wait Then Exit Sub
-            Try
-                Window = WaitForWindow(If(Accepted, "Multiscreen Blank", "Multiscreen Blank - End User License Agreement"), Process)
-                Exit For
-            Catch ex As TimeoutException When Process.HasExited AndAlso Attempt < 3
-            End Try
-        Next
+        Dim psi As New ProcessStartInfo("mono", """" & Exe & """ " & Args) With {.UseShellExecute = False, .WorkingDirectory = Dir}
+        psi.EnvironmentVariables("MONO_IOMAP") = "all"
+        Process = Process.Start(psi)
+        If Wait Then Window = WaitForWindow(If(Accepted, "Multiscreen Blank", "Multiscreen Blank - End User License Agreement"), Process)
     End Sub
 
     'Where the first window (the main window, or the licence dialog) stands.
@@ -152,6 +144,13 @@ Public Class ProgramRun
         Assert.True(Process.WaitForExit(20000), "the program did not end")
         Return File.ReadAllText(IniFile)
     End Function
+
+    'The program that the helper started again: its main window shows, and /quit ends it.
+    Public Sub ShowsAgainAndQuits()
+        WaitForWindow("Multiscreen Blank")
+        RunMono(Exe, "/quit")
+        Assert.False(ProgramRuns(Exe, 20000, Ending:=True), "the program started again did not end")
+    End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If Not Process.HasExited Then RunMono(Exe, "/quit")

@@ -110,8 +110,8 @@ Public Class SettingsTests
             Dim Settings = run.OpenSettings()
             ClickAt(Settings, 47, 85) '"Start with Windows"
             ClickAt(Settings, 280, 466) 'OK
-            Dim Watch = Stopwatch.StartNew() 'Mono writes the registry's file a few seconds later
-            While Not File.ReadAllText(RunKey).Contains(run.Exe) AndAlso Watch.ElapsedMilliseconds < 15000
+            Dim Watch = Stopwatch.StartNew() 'Mono writes the registry's file a few seconds later (on a new machine, makes it then)
+            While Not (File.Exists(RunKey) AndAlso File.ReadAllText(RunKey).Contains(run.Exe)) AndAlso Watch.ElapsedMilliseconds < 15000
                 Threading.Thread.Sleep(500)
             End While
             Assert.Contains(run.Exe & "&quot; /minimized", File.ReadAllText(RunKey))

@@ -50,11 +50,7 @@ Public Class UpdateTests
             'The stand-in installer leaves the version as it was: the program the helper starts again only tells of the update.
             File.WriteAllText(Install.IniFile, File.ReadAllText(Install.IniFile).Replace("Mode = 3", "Mode = 1"))
             Assert.Equal("/verysilent /exitcode:0", WaitForFile(Path.Combine(UpdateDir, "installer.log")).Split({vbLf}, StringSplitOptions.None)(0))
-            'The program the helper starts again (now and then Mono cannot open the display for it, and it ends at once).
-            If ProgramRuns(Install.Exe, 30000) AndAlso ProgramRuns(Install.Exe, 10000, Ending:=True) Then
-                RunMono(Install.Exe, "/quit")
-                Assert.False(ProgramRuns(Install.Exe, 20000, Ending:=True), "the program started again did not end")
-            End If
+            Install.ShowsAgainAndQuits()
         End Using
     End Sub
 

@@ -30,7 +30,7 @@ Module mdlMain
                     Dim psi As New ProcessStartInfo
                     psi.UseShellExecute = True
                     psi.WorkingDirectory = My.Application.Info.DirectoryPath
-                    psi.FileName = My.Application.Info.DirectoryPath & "\MultiscreenBlank2.exe"
+                    psi.FileName = Path.Combine(My.Application.Info.DirectoryPath, "MultiscreenBlank2.exe")
                     Dim p As Process = Process.Start(psi)
                 Case "/optimize", "/optimizeall", "/optimizequeue", "/optimizeallqueue"
                     frmSplash.Show()
