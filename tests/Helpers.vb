@@ -229,6 +229,14 @@ Public Module Screens
         End Using
     End Function
 
+    'What a line of the screen shows, Width pixels from X, Y on, to compare with what it shows at another time.
+    Public Function ScreenLine(X As Integer, Y As Integer, Width As Integer) As String
+        Using Bmp As New Drawing.Bitmap(Width, 1), g = Drawing.Graphics.FromImage(Bmp)
+            g.CopyFromScreen(X, Y, 0, 0, New Drawing.Size(Width, 1))
+            Return String.Join(",", Enumerable.Range(0, Width).Select(Function(i) Bmp.GetPixel(i, 0).ToArgb()))
+        End Using
+    End Function
+
     'The pointer moved to a point of a window, as a user's hand moves it (to open a submenu).
     Public Sub MoveTo(Window As Drawing.Point, X As Integer, Y As Integer)
         Xdotool("mousemove " & (Window.X + X) & " " & (Window.Y + Y))

@@ -39,4 +39,26 @@ Public Class TrayTests
             Assert.Equal(255, ScreenPixel(Banner.X, Banner.Y).B)
         End Using
     End Sub
+
+    'The Debug drop-down opened from Debug at that height of the tray menu, and a line through each text after its separator: the update status, then each screen's.
+    Private Function DebugLines(tray As Tray, DebugY As Integer) As String()
+        ClickAt(tray.Icon, 0, 0, 3)
+        MoveTo(New Drawing.Point(1090, DebugY), 0, 0)
+        MoveTo(New Drawing.Point(1190, DebugY), 0, 0)
+        Return {97, 119, 141}.Select(Function(Y) ScreenLine(800, DebugY + Y, 470)).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub TheDebugMenuShowsTheUpdateStatusAndEachScreensStateAsTheyAreWhenItOpens()
+        Using tray As New Tray(), run As New ProgramRun(Ini:=TrayIni, Args:="/debug")
+            Dim Before = DebugLines(tray, 46)
+            ClickAt(New Drawing.Point(1100, 48), 0, 0) '"Force Update Notification", which adds the tray's update item above Debug
+            run.Send("/blank id 2")
+            Dim After = DebugLines(tray, 68)
+            Keys("", "Escape")
+            Assert.NotEqual(Before(0), After(0)) 'No update available, then Ready to download
+            Assert.Equal(Before(1), After(1)) 'the first screen as it was
+            Assert.NotEqual(Before(2), After(2)) 'the second screen, then blank
+        End Using
+    End Sub
 End Class

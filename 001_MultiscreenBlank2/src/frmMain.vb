@@ -1861,11 +1861,18 @@ Partial Public Class frmMain
             sb.AppendLine("Screen " & Scr.DeviceName & ": " & RectToStr(Scr.Bounds) & If(Scr.Primary, " (primary)", "") & ", DPI " & Dpi.Width & "x" & Dpi.Height)
         Next
         For Each m As MonitorIcon In pnlMonitors.Controls
-            sb.AppendLine("Virtual screen " & m.ResolveDisplayName() & ": " & m.BoundsString & ", group " & m.Group & ", " & m.State.ToString())
+            sb.AppendLine(MonitorLine(m))
         Next
         sb.AppendLine()
         If IO.File.Exists(Config.FileName) Then sb.AppendLine(IO.File.ReadAllText(Config.FileName))
         Return sb.ToString()
+    End Function
+
+    ''' <summary>
+    ''' A screen's name, bounds, group and state, as DumpHardwareConfig and the Debug menu show them.
+    ''' </summary>
+    Private Function MonitorLine(ByVal m As MonitorIcon) As String
+        Return "Virtual screen " & m.ResolveDisplayName() & ": " & m.BoundsString & ", group " & m.Group & ", " & m.State.ToString()
     End Function
 #End Region
 
@@ -2228,6 +2235,20 @@ Partial Public Class frmMain
 
     Private Sub mnuAppContextDebugUpdate_Click(sender As Object, e As EventArgs) Handles mnuAppContextDebugUpdate.Click
         UpdateNotifier.SetUpdateStatus(AppUpdateStatus.AvailableToDownload)
+    End Sub
+
+    ''' <summary>
+    ''' What stands after mnuAppContextDebugSeparator: the update status and each screen's state, as they are now.
+    ''' </summary>
+    Private Sub mnuAppContextDebug_DropDownOpening(sender As Object, e As EventArgs) Handles mnuAppContextDebug.DropDownOpening
+        Dim Items As ToolStripItemCollection = mnuAppContextDebug.DropDownItems
+        While Items.Count > Items.IndexOf(mnuAppContextDebugSeparator) + 1
+            Items.RemoveAt(Items.Count - 1)
+        End While
+        Items.Add("Update status: " & UpdateStatusToString(UpdateNotifier.GetUpdateStatus))
+        For Each m As MonitorIcon In pnlMonitors.Controls
+            Items.Add(MonitorLine(m))
+        Next
     End Sub
 
     Private Sub DumpHardwareConfigToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DumpHardwareConfigToolStripMenuItem.Click
