@@ -12,7 +12,7 @@ Public Class ConfigHelperTests
     Public Sub RestartWaitsForTheProcessOrTheDelayThenStartsTheProgram()
         Using run As New ProgramRun()
             Dim helper = Path.Combine(run.Dir, "MultiscreenBlank2Config.exe")
-            Dim waiting = Process.Start(New ProcessStartInfo("mono", """" & helper & """ /restart:p" & run.Process.Id) With {.UseShellExecute = False, .WorkingDirectory = run.Dir})
+            Dim waiting = StartMono(helper, "/restart:p" & run.Process.Id)
             Threading.Thread.Sleep(3000)
             Assert.False(waiting.HasExited, "the helper did not wait for the program")
             run.Quit()
@@ -70,11 +70,9 @@ Public Class ConfigHelperTests
     <Fact>
     Public Sub AFailingSwitchEndsInTheHelpersMessage()
         Dim dir = HelperDir()
-        Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(dir, "MultiscreenBlank2Config.exe") & """ /optimize:MultiscreenBlank2.exe") With {.UseShellExecute = False, .WorkingDirectory = dir}
-        psi.EnvironmentVariables("MONO_IOMAP") = "all"
-        psi.EnvironmentVariables("windir") = NewTempDir()
+        Dim env As New Dictionary(Of String, String) From {{"windir", NewTempDir()}}
         'No ngen.exe under %windir%: the helper shows its error message (over its splash, of the same title) and ends once it is answered.
-        Dim helper = Process.Start(psi)
+        Dim helper = StartMono(Path.Combine(dir, "MultiscreenBlank2Config.exe"), "/optimize:MultiscreenBlank2.exe", env)
         Assert.False(helper.WaitForExit(8000), "the helper ended without its message")
         PressReturnOn("Multiscreen Blank Installer")
         Assert.True(helper.WaitForExit(10000), "the helper's message was not answered")

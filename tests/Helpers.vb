@@ -19,8 +19,8 @@ Module Helpers
         Return d
     End Function
 
-    'Starts exe with args under mono; presses Return on any window titled answerTitle; returns the exit code.
-    Public Function RunMono(exe As String, args As String, Optional answerTitle As String = Nothing, Optional env As Dictionary(Of String, String) = Nothing, Optional timeoutMs As Integer = 60000) As Integer
+    'Starts exe with args under mono, from its folder, with MONO_IOMAP=all and env.
+    Public Function StartMono(exe As String, args As String, Optional env As Dictionary(Of String, String) = Nothing) As Process
         Dim psi As New ProcessStartInfo("mono", """" & exe & """ " & args) With {.UseShellExecute = False, .WorkingDirectory = Path.GetDirectoryName(exe)}
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
         If env IsNot Nothing Then
@@ -28,7 +28,12 @@ Module Helpers
                 psi.EnvironmentVariables(kv.Key) = kv.Value
             Next
         End If
-        Dim p = Process.Start(psi)
+        Return Process.Start(psi)
+    End Function
+
+    'Starts exe with args under mono; presses Return on any window titled answerTitle; returns the exit code.
+    Public Function RunMono(exe As String, args As String, Optional answerTitle As String = Nothing, Optional env As Dictionary(Of String, String) = Nothing, Optional timeoutMs As Integer = 60000) As Integer
+        Dim p = StartMono(exe, args, env)
         Dim watch = Stopwatch.StartNew()
         While Not p.WaitForExit(500)
             If answerTitle IsNot Nothing Then PressReturnOn(answerTitle)
@@ -99,9 +104,7 @@ Public Class ProgramRun
 
     'Starts the program from its folder (again, after it ended).
     Public Sub Start(Args As String, Optional Wait As Boolean = True, Optional Accepted As Boolean = True)
-        Dim psi As New ProcessStartInfo("mono", """" & Exe & """ " & Args) With {.UseShellExecute = False, .WorkingDirectory = Dir}
-        psi.EnvironmentVariables("MONO_IOMAP") = "all"
-        Process = Process.Start(psi)
+        Process = StartMono(Exe, Args)
         If Wait Then Window = WaitForWindow(If(Accepted, "Multiscreen Blank", "Multiscreen Blank - End User License Agreement"), Process)
     End Sub
 
@@ -179,6 +182,13 @@ Public Class Tray
         ClickAt(Icon, 0, 0, 3)
         Threading.Thread.Sleep(800)
         ClickAt(New Drawing.Point(1090, Y), 0, 0)
+    End Sub
+
+    'Opens the icon's menu and the drop-down of its item at that height, the pointer over the item and then over the drop-down beside it.
+    Public Sub OpenSubmenu(Y As Integer)
+        ClickAt(Icon, 0, 0, 3)
+        MoveTo(New Drawing.Point(1090, Y), 0, 0)
+        MoveTo(New Drawing.Point(1190, Y), 0, 0)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

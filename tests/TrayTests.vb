@@ -29,9 +29,7 @@ Public Class TrayTests
     <Fact>
     Public Sub TheDebugMenuAfterDebugShowsTheDisplayChangeBannerWhichDismisses()
         Using tray As New Tray(), run As New ProgramRun(Ini:=TrayIni, Args:="/debug")
-            ClickAt(tray.Icon, 0, 0, 3)
-            MoveTo(New Drawing.Point(1090, 46), 0, 0) '"Debug", below Restore
-            MoveTo(New Drawing.Point(1190, 46), 0, 0) 'its menu opens over this one
+            tray.OpenSubmenu(46) '"Debug", below Restore; its menu opens over this one
             ClickAt(New Drawing.Point(1100, 70), 0, 0) '"Force Reload Notification"
             Dim Banner As New Drawing.Point(run.Window.X + 524, run.Window.Y + 78)
             Assert.Equal(192, ScreenPixel(Banner.X, Banner.Y).B)
@@ -42,9 +40,7 @@ Public Class TrayTests
 
     'The Debug drop-down opened from Debug at that height of the tray menu, and a line through each text after its separator: the update status, then each screen's.
     Private Function DebugLines(tray As Tray, DebugY As Integer) As String()
-        ClickAt(tray.Icon, 0, 0, 3)
-        MoveTo(New Drawing.Point(1090, DebugY), 0, 0)
-        MoveTo(New Drawing.Point(1190, DebugY), 0, 0)
+        tray.OpenSubmenu(DebugY)
         Return {97, 119, 141}.Select(Function(Y) ScreenLine(800, DebugY + Y, 470)).ToArray()
     End Function
 

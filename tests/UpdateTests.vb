@@ -26,7 +26,7 @@ Public Class UpdateTests
         l.Start()
         StartServer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
         l.Stop()
-        Server = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(StubsDir, "UpdateServer.exe") & """ " & StartServer & " """ & Folder & """") With {.UseShellExecute = False})
+        Server = StartMono(Path.Combine(StubsDir, "UpdateServer.exe"), StartServer & " """ & Folder & """")
         Threading.Thread.Sleep(1500)
     End Function
 
