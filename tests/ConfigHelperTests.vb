@@ -1,10 +1,14 @@
 'MultiscreenBlank2Config.exe, started with its switches as 001 and its users start it.
 Public Class ConfigHelperTests
-    Private Function WriteUpdateIni(dir As String, exitCode As Integer) As String
+    'An update.ini naming the stand-in installer and its MD5 (or Hash), then Extra lines; returns the installer's log.
+    Private Function WriteUpdateIni(dir As String, exitCode As Integer, Optional Hash As String = Nothing, Optional Extra As String = "") As String
         Dim installer = Path.Combine(dir, "setup", "Installer.exe")
         Directory.CreateDirectory(Path.GetDirectoryName(installer))
         File.Copy(Path.Combine(StubsDir, "Installer.exe"), installer)
-        File.WriteAllText(Path.Combine(dir, "update.ini"), "[Update]" & vbCrLf & "Filename=" & installer & vbCrLf & "SetupCommandLineArgs=/verysilent /exitcode:" & exitCode & vbCrLf)
+        Using md5 = Security.Cryptography.MD5.Create()
+            If Hash Is Nothing Then Hash = BitConverter.ToString(md5.ComputeHash(File.ReadAllBytes(installer))).Replace("-", "")
+        End Using
+        File.WriteAllText(Path.Combine(dir, "update.ini"), "[Update]" & vbCrLf & "Filename=" & installer & vbCrLf & "SetupCommandLineArgs=/verysilent /exitcode:" & exitCode & vbCrLf & "Hash=" & Hash & vbCrLf & Extra)
         Return Path.Combine(dir, "setup", "installer.log")
     End Function
 
@@ -29,7 +33,7 @@ Public Class ConfigHelperTests
     <Fact>
     Public Sub UpdateRunsThePayloadThenRelaunches()
         Dim dir = HelperDir()
-        Dim log = WriteUpdateIni(dir, 0)
+        Dim log = WriteUpdateIni(dir, 0, Extra:="A note, no setting" & vbCrLf) 'a line with no "=" or ":" is read past
         Dim main = Path.Combine(dir, "MultiscreenBlank2.exe")
         RunMono(Path.Combine(dir, "MultiscreenBlank2Config.exe"), "/update /pid:999999 /restart """ & main & """")
         Assert.Equal("/verysilent /exitcode:0", WaitForFile(log).Trim())
@@ -43,6 +47,21 @@ Public Class ConfigHelperTests
         Dim main = Path.Combine(dir, "MultiscreenBlank2.exe")
         RunMono(Path.Combine(dir, "MultiscreenBlank2Config.exe"), "/update /pid:999999 /restart """ & main & """", "Update failed")
         Assert.Equal("/updatefailed", WaitForFile(Path.Combine(dir, "installer.log")).Trim())
+    End Sub
+
+    <Fact>
+    Public Sub APayloadOfAnotherHashIsNotRunUnlessUnverifiedFilesAreAllowed()
+        Dim dir = HelperDir()
+        Dim log = WriteUpdateIni(dir, 0, Hash:="0123456789ABCDEF0123456789ABCDEF")
+        Dim main = Path.Combine(dir, "MultiscreenBlank2.exe")
+        RunMono(Path.Combine(dir, "MultiscreenBlank2Config.exe"), "/update /pid:999999 /restart """ & main & """", "Update failed")
+        Assert.Equal("/updatefailed", WaitForFile(Path.Combine(dir, "installer.log")).Trim())
+        Assert.False(File.Exists(log), "the payload ran")
+
+        dir = HelperDir()
+        log = WriteUpdateIni(dir, 0, Hash:="0123456789ABCDEF0123456789ABCDEF", Extra:="[MultiscreenBlank]" & vbCrLf & "SkipValidation = True" & vbCrLf)
+        RunMono(Path.Combine(dir, "MultiscreenBlank2Config.exe"), "/update", "Update failed")
+        Assert.Equal("/verysilent /exitcode:0", WaitForFile(log).Trim())
     End Sub
 
     <Fact>

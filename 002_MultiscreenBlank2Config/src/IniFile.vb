@@ -41,28 +41,32 @@ Public Class IniFile
         Dim strLine As String = ""
         Dim strSection As String = ""
         Dim key As String = "", value As String = ""
-        While Not fReader.EndOfStream
-            strLine = fReader.ReadLine.Trim
-            If strLine <> "" AndAlso strLine(0) <> "#"c AndAlso strLine(0) <> ";"c AndAlso strLine(0) <> "'"c Then
-                If strLine <> "" AndAlso strLine(0) = "["c Then
-                    strSection = strLine.Substring(1, strLine.Length - 2)
-                    keepSections = True : isEmpty = False
-                Else
-                    Dim StringSplit() As String = strLine.Split({"="c, ":"c}, 2)
-                    key = StringSplit(0).Trim
-                    ' Handle quotes
-                    value = StringSplit(1).Trim(" "c, """"c, "'"c)
-                    ' Unescape special characters
-                    value = value.Replace("\\", ":??:").Replace("\n", vbNewLine).Replace("\t", vbTab).Replace(":??:", "\")
-                    ' Load into the cache
-                    _SetValue(strSection, key, value)
-                    isEmpty = False
+        Try
+            While Not fReader.EndOfStream
+                strLine = fReader.ReadLine.Trim
+                If strLine <> "" AndAlso strLine(0) <> "#"c AndAlso strLine(0) <> ";"c AndAlso strLine(0) <> "'"c Then
+                    If strLine <> "" AndAlso strLine(0) = "["c Then
+                        strSection = strLine.Substring(1, strLine.Length - 2)
+                        keepSections = True : isEmpty = False
+                    Else
+                        Dim StringSplit() As String = strLine.Split({"="c, ":"c}, 2)
+                        key = StringSplit(0).Trim
+                        ' Handle quotes: a quoted value loses only its own quotes. A line with no separator has an empty value.
+                        value = If(StringSplit.Length > 1, StringSplit(1), "").Trim(" "c)
+                        If value.Length > 1 AndAlso (value(0) = """"c Or value(0) = "'"c) AndAlso value(value.Length - 1) = value(0) Then value = value.Substring(1, value.Length - 2) Else value = value.Trim(""""c, "'"c)
+                        ' Unescape special characters
+                        value = value.Replace("\\", ":??:").Replace("\n", vbNewLine).Replace("\t", vbTab).Replace(":??:", "\")
+                        ' Load into the cache
+                        _SetValue(strSection, key, value)
+                        isEmpty = False
+                    End If
                 End If
-            End If
-        End While
-        ' If we don't have any settings, save in section-preserving format.
-        If isEmpty Then keepSections = True
-        fReader.Close()
+            End While
+            ' If we don't have any settings, save in section-preserving format.
+            If isEmpty Then keepSections = True
+        Finally
+            fReader.Close()
+        End Try
     End Sub
     Public Sub Save(Optional FileFormat As ConfigFileFormat = ConfigFileFormat.Default, Optional SectionDelimiterCount As Integer = 0)
         ' If we have it set to use the default format, then just determine what format to use based on what we know about this config.
@@ -102,7 +106,7 @@ Public Class IniFile
             Select Case FileFormat
                 Case ConfigFileFormat.Legacy : fWriter.WriteLine(rawKey & "=" & value)
                 Case ConfigFileFormat.Sectioned : fWriter.WriteLine(rawKey & " = " & value)
-                Case ConfigFileFormat.Flat : fWriter.WriteLine(key & "." & rawKey & " = " & value)
+                Case ConfigFileFormat.Flat : fWriter.WriteLine(IIf(key = "", "", key & ".") & rawKey & " = " & value)
                 Case Else : Throw New Exception("Bad setting format")
             End Select
         Next
@@ -114,7 +118,7 @@ Public Class IniFile
         End Get
     End Property
     Private Function _GetValue(ByVal Section As String, ByVal Key As String, ByVal [Default] As String) As String
-        Dim extKey = Section & "." & Key
+        Dim extKey As String = IIf(Section = "", "", Section & ".") & Key
         If s_cache.ContainsKey(extKey) Then
             Return s_cache(extKey)
         Else

@@ -49,6 +49,11 @@ Module mdlUpdater
                 UpdateFail("The specified payload file was not found: " & SetupFile)
                 Exit Sub
             End If
+            'Run only the payload whose MD5 the program recorded, unless its user allowed unverified files.
+            If Not ini.GetBoolean("MultiscreenBlank", "SkipValidation", False) AndAlso (Hash = "" OrElse Not String.Equals(GetMD5(SetupFile), Hash, StringComparison.OrdinalIgnoreCase)) Then
+                UpdateFail("File verification failed. The downloaded file may be corrupt. Please try to download again.")
+                Exit Sub
+            End If
             If myPID <> "" Then
                 Try
                     Dim oldProcess = Process.GetProcessById(myPID)
@@ -61,6 +66,7 @@ Module mdlUpdater
                                 oldProcess.Kill()
                             Catch ex As Exception
                                 UpdateFail("Could not close main Multiscreen Blank process. Please close it and retry the update.")
+                                Exit Sub
                             End Try
                             Exit While
                         End If
@@ -95,6 +101,12 @@ Module mdlUpdater
             End If
         End Try
     End Sub
+
+    Private Function GetMD5(Filename As String) As String
+        Using md5 = Security.Cryptography.MD5.Create(), stream = File.OpenRead(Filename)
+            Return BitConverter.ToString(md5.ComputeHash(stream)).Replace("-", "")
+        End Using
+    End Function
 
     Private Sub UpdateFail(ByVal MessageText As String, Optional ByVal PromptManual As Boolean = False)
         UpdateProgress("Update failed")
