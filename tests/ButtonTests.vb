@@ -15,6 +15,10 @@ Public Class ButtonTests
         Using run As New ProgramRun()
             run.Click(78 + 15, 336 + 15) 'the freeze part button: the screen, captured, fills it
             WaitForWindow("frmSnip", run.Process)
+            Drag(400, 250, 600, 250) 'a line, no region: the capture ends and the desktop shows undimmed again
+            Assert.Equal(Drawing.Color.Black.ToArgb(), ScreenPixel(10, 10).ToArgb())
+            run.Click(78 + 15, 336 + 15)
+            WaitForWindow("frmSnip", run.Process)
             Drag(400, 250, 600, 400)
             Dim State = run.QuitState()
             Assert.Single(State)

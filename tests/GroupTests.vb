@@ -19,7 +19,8 @@ Public Class GroupTests
 
     <Fact>
     Public Sub GroupSelectorsBlankAndRevealTheGroupsScreensAfterARestart()
-        Using run As New ProgramRun(Ini:=TwoGroups)
+        'A section's name is read whatever its case.
+        Using run As New ProgramRun(Ini:=TwoGroups.Replace("[Groups]", "[groups]"))
             run.Send("/blank group 1")
             run.Send("/blank group 0")
             run.Send("/reveal group 0")

@@ -92,8 +92,12 @@ Public Class ProgramRun
         End Get
     End Property
 
+    'What the program's environment adds to the test run's (LANG, say).
+    Private ReadOnly Env As Dictionary(Of String, String)
+
     'Starts the program; with Accepted, from an ini in which the licence was accepted, as after a user's first start.
-    Public Sub New(Optional Accepted As Boolean = True, Optional Ini As String = "", Optional Args As String = "", Optional Wait As Boolean = True)
+    Public Sub New(Optional Accepted As Boolean = True, Optional Ini As String = "", Optional Args As String = "", Optional Wait As Boolean = True, Optional Env As Dictionary(Of String, String) = Nothing)
+        Me.Env = Env
         For Each f In Directory.GetFiles(BinDir).Where(Function(n) Not n.Contains(".ini"))
             File.Copy(f, Path.Combine(Dir, Path.GetFileName(f)))
         Next
@@ -104,7 +108,7 @@ Public Class ProgramRun
 
     'Starts the program from its folder (again, after it ended).
     Public Sub Start(Args As String, Optional Wait As Boolean = True, Optional Accepted As Boolean = True)
-        Process = StartMono(Exe, Args)
+        Process = StartMono(Exe, Args, Env)
         If Wait Then Window = WaitForWindow(If(Accepted, "Multiscreen Blank", "Multiscreen Blank - End User License Agreement"), Process)
     End Sub
 

@@ -70,10 +70,21 @@ Public Class UpdateTests
 
     <Fact>
     Public Sub AServerThatCannotBeReachedIsReportedWithoutACrash()
-        Using run As New ProgramRun(Ini:=UpdaterIni(9, 1))
+        'In a culture that writes dates day first with dots, the check's date is still kept month first, as it is read.
+        Using run As New ProgramRun(Ini:=UpdaterIni(9, 1), Env:=New Dictionary(Of String, String) From {{"LANG", "de_DE.UTF-8"}})
             Threading.Thread.Sleep(5000)
             Assert.False(run.Process.HasExited)
-            Assert.Contains("LastCheck", run.Quit())
+            Assert.Contains("LastCheck = """ & Date.Today.ToString("MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture) & """", run.Quit())
+            Assert.False(File.Exists(Path.Combine(UpdateDir, "update.ini")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnUpdateThatCannotBeSavedIsReportedAsAFailedDownload()
+        Dim Port = StartServer("/verysilent")
+        Directory.CreateDirectory(Path.Combine(UpdateDir, "setup.exe")) 'a folder where the download would be written
+        Using run As New ProgramRun(Ini:=UpdaterIni(Port, 2))
+            WaitForWindow("Download failed", run.Process) 'the main window's update link
             Assert.False(File.Exists(Path.Combine(UpdateDir, "update.ini")))
         End Using
     End Sub

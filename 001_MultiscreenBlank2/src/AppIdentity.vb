@@ -1,7 +1,7 @@
 Module AppIdentity
 
     'Needed to check if the app is running as a packaged app
-    Private Const APPMODEL_ERROR_NO_PACKAGE As Integer = 998
+    Private Const APPMODEL_ERROR_NO_PACKAGE As Integer = 15700
     Private Declare Unicode Function GetCurrentPackageFullName Lib "kernel32.dll" (ByRef packageFullNameLength As UInteger, ByVal packageFullName As System.Text.StringBuilder) As Integer
 
     ''' <summary>

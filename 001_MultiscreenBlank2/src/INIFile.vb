@@ -54,9 +54,10 @@ Public Class INIFile
     ''' </summary>
     ''' <param name="Ini">The other INIFile class.</param>
     Public Sub CopyFrom(ByVal Ini As INIFile)
-        ' The entries go into a new dictionary, so later writes to either object stay separate.
-        ' strFilename is not copied, so Save still targets this object's own file.
-        s_cache = New Dictionary(Of String, String)(Ini.s_cache)
+        ' The entries go into a new dictionary with the same case-insensitive keys, so later writes
+        ' to either object stay separate. strFilename is not copied, so Save still targets this
+        ' object's own file.
+        s_cache = New Dictionary(Of String, String)(Ini.s_cache, StringComparer.OrdinalIgnoreCase)
         isEmpty = Ini.isEmpty
         keepSections = Ini.keepSections
     End Sub
@@ -144,9 +145,11 @@ Public Class INIFile
                         valPaddingStr = curValue(0)
                     End If
                     If lineparts.Length > 1 Then
-                        ' Strips spaces and any mix of double and single quotes from both ends, so
-                        ' ' "a b" ' gives a b.
-                        curValue = DirectCast(lineparts(1), String).Trim(" "c, Chr(34), "'"c)
+                        ' A quoted value loses its spaces outside the quotes and the quotes
+                        ' themselves, so ' " a b " ' gives " a b ". Any other value loses spaces
+                        ' and any mix of double and single quotes at both ends.
+                        curValue = DirectCast(lineparts(1), String).Trim(" "c)
+                        If (valPaddingStr = "'" Or valPaddingStr = """") AndAlso curValue.Length > 1 AndAlso curValue(curValue.Length - 1) = valPaddingStr Then curValue = curValue.Substring(1, curValue.Length - 2) Else curValue = curValue.Trim(" "c, Chr(34), "'"c)
                     End If
                     If valPaddingStr = "'" Or valPaddingStr = """" Then
                         ' "\\" is parked as a placeholder first so that "\\n" becomes a backslash
@@ -270,7 +273,7 @@ Public Class INIFile
                 Case ConfigFileFormat.Sectioned
                     TW.WriteLine(curKey & " = " & curValue)
                 Case ConfigFileFormat.Flat
-                    TW.WriteLine(curSection & "." & curKey & " = " & curValue)
+                    TW.WriteLine(CStr(IIf(curSection = "", "", curSection & ".")) & curKey & " = " & curValue)
                 Case Else
                     Throw New Exception("Bad setting format")
             End Select
@@ -303,7 +306,7 @@ Public Class INIFile
         If SectionKey = "" Then Return New Dictionary(Of String, String)(s_cache)
         Dim retDict As New Dictionary(Of String, String)
         For Each setKVP As KeyValuePair(Of String, String) In s_cache
-            If setKVP.Key.StartsWith(SectionKey) Then
+            If setKVP.Key.StartsWith(SectionKey & ".", StringComparison.OrdinalIgnoreCase) Then
                 ' Drops the section name and the period after it, so "Display.Color" under
                 ' "Display" becomes "Color".
                 retDict.Add(setKVP.Key.Substring(SectionKey.Length + 1), setKVP.Value)
@@ -319,11 +322,11 @@ Public Class INIFile
     ''' <param name="SectionKey">The Section name to be removed.</param>
     Public Sub DeleteSection(ByVal SectionKey As String)
         'Remove all specific settings
-        Dim NewDict As New Dictionary(Of String, String)
+        Dim NewDict As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
         ' Builds a new dictionary rather than removing entries while enumerating, which would
         ' throw.
         For Each setKVP As KeyValuePair(Of String, String) In s_cache
-            If setKVP.Key.StartsWith(SectionKey) = False Then
+            If setKVP.Key.StartsWith(SectionKey & ".", StringComparison.OrdinalIgnoreCase) = False Then
                 NewDict.Add(setKVP.Key, setKVP.Value)
             End If
         Next
@@ -412,8 +415,12 @@ Public Class INIFile
     Public Function GetFloat(ByVal Key As String, ByVal [Default] As Single) As Single
         Dim str As String = _GetValue(Key, [Default])
         'Maybe a bit of internationalization?
-        Dim r As Single = Convert.ToSingle(str.Replace(",", "."), System.Globalization.CultureInfo.InvariantCulture)
-        Return r
+        Try
+            Dim r As Single = Convert.ToSingle(str.Replace(",", "."), System.Globalization.CultureInfo.InvariantCulture)
+            Return r
+        Catch ex As System.FormatException
+            Return [Default]
+        End Try
     End Function
 
     Public Overloads Function GetBoolean(ByVal Section As String, ByVal Key As String, ByVal [Default] As Boolean) As Boolean

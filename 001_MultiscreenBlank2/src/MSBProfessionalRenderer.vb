@@ -35,8 +35,8 @@ Public Class MSBProfessionalRenderer
 
         End If
         ForegroundPenDisabled = New Pen(Color.FromArgb(128, 128, 128), 1)
-        ' Mono raises RenderItemText from the base OnRenderItemText alone, so there the handler is called from the override below.
-        If IsMono() Then RemoveHandler Me.RenderItemText, AddressOf DarkToolStripProfessionalRenderer_RenderItemText
+        ' RenderItemText is raised from the base OnRenderItemText alone, which the handler calls, so the handler is called from the override below.
+        RemoveHandler Me.RenderItemText, AddressOf DarkToolStripProfessionalRenderer_RenderItemText
     End Sub
 
     Protected Overrides Sub OnRenderArrow(ByVal e As System.Windows.Forms.ToolStripArrowRenderEventArgs)
@@ -69,8 +69,8 @@ Public Class MSBProfessionalRenderer
     End Sub
 
     Protected Overrides Sub OnRenderItemText(ByVal e As System.Windows.Forms.ToolStripItemTextRenderEventArgs)
-        ' Do nothing here as the DarkToolStripProfessionalRenderer_RenderItemText handler does stuff.
-        If IsMono() Then DarkToolStripProfessionalRenderer_RenderItemText(Me, e)
+        ' The DarkToolStripProfessionalRenderer_RenderItemText handler sets the colour and draws the text through the base method.
+        DarkToolStripProfessionalRenderer_RenderItemText(Me, e)
     End Sub
 
     Private Sub DarkToolStripProfessionalRenderer_RenderItemText(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemTextRenderEventArgs) Handles Me.RenderItemText
@@ -105,6 +105,7 @@ Public Class MSBProfessionalRenderer
                 Dim imageAttributes As New ImageAttributes()
                 imageAttributes.SetColorMatrix(colorMatrix)
                 e.Graphics.DrawImage(img, r, 0, 0, r.Size.Width, r.Size.Height, GraphicsUnit.Pixel, imageAttributes)
+                imageAttributes.Dispose()
             Else
 
                 ' Without scaling, the top-left of the image is drawn at native pixels; otherwise

@@ -54,7 +54,7 @@ Public Class MonitorIcon
             Return _Group
         End Get
         Set(ByVal value As Integer)
-            If Group < 0 Then
+            If value < 0 Then
                 Throw New Exception("Group must be 0 or greater")
             Else
                 _Group = value

@@ -84,7 +84,7 @@ Partial Public Class frmMain
                             Next
                         End If
                     Catch ex As Exception
-                        Debugger.Break()
+                        If Debugger.IsAttached Then Debugger.Break()
                     End Try
                     Try
                         If ShouldRestoreAtStartup() Then
@@ -97,7 +97,7 @@ Partial Public Class frmMain
                             End If
                         End If
                     Catch ex As Exception
-                        Debugger.Break()
+                        If Debugger.IsAttached Then Debugger.Break()
                     End Try
 
                     Me.Visible = False
@@ -353,14 +353,16 @@ Partial Public Class frmMain
             ' With no explicit IconMode, the icon follows the taskbar theme. SystemUsesLightTheme
             ' = 0 (dark) picks the light icon, and any other value picks the dark one. If the key
             ' is missing, the unscaled colour icon stays.
-            If My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Themes\Personalize") IsNot Nothing Then
-                Dim theme = CInt(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Themes\Personalize", "SystemUsesLightTheme", "1"))
-                If theme = 0 Then
-                    Icon = New Icon(My.Resources.MSBLight, SystemInformation.SmallIconSize)
-                Else
-                    Icon = New Icon(My.Resources.MSBDark, SystemInformation.SmallIconSize)
+            Using Personalize = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Themes\Personalize")
+                If Personalize IsNot Nothing Then
+                    Dim theme = CInt(Personalize.GetValue("SystemUsesLightTheme", "1"))
+                    If theme = 0 Then
+                        Icon = New Icon(My.Resources.MSBLight, SystemInformation.SmallIconSize)
+                    Else
+                        Icon = New Icon(My.Resources.MSBDark, SystemInformation.SmallIconSize)
+                    End If
                 End If
-            End If
+            End Using
         End If
 
         ' Nothing here is Color.Empty, meaning no dot. A pending reload overrides any update
@@ -384,7 +386,9 @@ Partial Public Class frmMain
             Using g = Graphics.FromImage(Bmp)
                 ' The dot fills the bottom-right quarter. On a 16 px icon it is 8x8 at (8,8).
                 Dim DotSize = Bmp.Width \ 2
-                g.FillEllipse(New SolidBrush(DotColor), New Rectangle(DotSize, DotSize, DotSize, DotSize))
+                Using Dot As New SolidBrush(DotColor)
+                    g.FillEllipse(Dot, New Rectangle(DotSize, DotSize, DotSize, DotSize))
+                End Using
             End Using
             Icon = BitmapToIcon(Bmp)
         End If
@@ -1808,7 +1812,7 @@ Partial Public Class frmMain
         Dim Status As AppUpdateStatus = CType(e, UpdateEventArgs).Status
         lblChecking.Visible = (Status = AppUpdateStatus.CheckInProgress)
         lnkUpdate.Visible = Not (Status = AppUpdateStatus.NoUpdate Or Status = AppUpdateStatus.CheckInProgress)
-        lnkUpdate.Text = If(Status = AppUpdateStatus.CheckFailed, "Update check failed", UpdateStatusToString(Status))
+        lnkUpdate.Text = UpdateStatusToString(Status)
         lnkUpdate.LinkColor = If(Status = AppUpdateStatus.CheckFailed, Color.DarkRed, GetUpdateColor(Status, False, IsDarkTheme))
         ToolTip1.SetToolTip(lnkUpdate, If(Status = AppUpdateStatus.CheckFailed, LastUpdateFailReason, ""))
         UpdateMenu(mnuAppContextInstallUpdate)

@@ -100,6 +100,7 @@ Public Class frmMessageBox
 
         'Auto-size
         Dim g As Graphics = Graphics.FromHwnd(Me.Handle)
+        g.Dispose()
         Dim messageWidth As Integer = Math.Max(TextRenderer.MeasureText(txtMessageTitle.Text, txtMessageTitle.Font).Width, TextRenderer.MeasureText(txtMessageBody.Text, txtMessageBody.Font).Width)
 
         Dim tmpWidth As Integer = txtMessageBody.Left + messageWidth + dlgSpace

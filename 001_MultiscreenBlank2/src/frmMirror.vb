@@ -486,6 +486,7 @@ Partial Public Class frmMirror
                         Dim Pic = CaptureCursor(DrawX, DrawY)
                         If Pic IsNot Nothing Then
                             g.DrawImage(Pic, New Point(DrawX - PhysicalBounds.X, DrawY - PhysicalBounds.Y))
+                            Pic.Dispose()
                         End If
                     Catch ex As Exception
                         Debug.Print("ERROR " & ex.Message)
@@ -670,8 +671,8 @@ Partial Public Class frmMirror
                     End Try
                 End If
                 DestroyIcon(iconHandle)
-                DestroyIcon(newIconInfo.hbmColor)
-                DestroyIcon(newIconInfo.hbmMask)
+                DeleteObject(newIconInfo.hbmColor)
+                DeleteObject(newIconInfo.hbmMask)
                 DestroyIcon(newIcon.hCursor)
             End If
         End If

@@ -631,7 +631,8 @@ Public Class frmScrap
                 Dim userresult As MsgBoxResult = MsgBox("This scrap contains an image. In order to restore this scrap, you will need to save it to disk first. Save now?" & vbNewLine & vbNewLine & "If you choose No, your scrap will not have a background image.", MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, mnuContextCopyCommandLine.Text)
                 If userresult = MsgBoxResult.Yes Then
                     Dim newFileName As String = ImageSaveAs()
-                    ret = ret & " image """ + newFileName + """"
+                    ' A cancelled save leaves no file to restore the image from.
+                    If newFileName <> "" Then ret = ret & " image """ + newFileName + """"
                 End If
             End If
 

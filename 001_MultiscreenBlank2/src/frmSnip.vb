@@ -22,7 +22,9 @@ Public Class frmSnip
         BackgroundImage = New Bitmap(SourceImage)
         Using g As Graphics = Graphics.FromImage(BackgroundImage)
             g.DrawImageUnscaled(SourceImage, New Point(0, 0))
-            g.FillRectangle(New SolidBrush(Color.FromArgb(128, 128, 128, 128)), ClientRectangle)
+            Using Dimming As New SolidBrush(Color.FromArgb(128, 128, 128, 128))
+                g.FillRectangle(Dimming, ClientRectangle)
+            End Using
         End Using
     End Sub
 
@@ -58,8 +60,8 @@ Public Class frmSnip
         ' continues the same drag from the same start.
         If SelectionRectangle.Width < 8 And SelectionRectangle.Height < 8 Then Exit Sub
         IsSelecting = False
-        If SelectionRectangle.Width < 4 And SelectionRectangle.Height < 4 Then
-            'Too small
+        If SelectionRectangle.Width < 4 Or SelectionRectangle.Height < 4 Then
+            'Too small: a line has no picture to clip
             DialogResult = DialogResult.Cancel
         Else
             'Clip the selection

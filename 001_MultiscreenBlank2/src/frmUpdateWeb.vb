@@ -394,7 +394,7 @@ Public Class frmUpdateWeb
                 extra = LastUpdateFailReason
         End Select
 
-        wb.Navigate(AppURL("UpdateFormUI") & $"?version={appversion}&variant={[variant]}&channel={channel}&state={state}&extra={extra}&os={os}&debug={debug}")
+        wb.Navigate(AppURL("UpdateFormUI") & $"?version={appversion}&variant={[variant]}&channel={channel}&state={state}&extra={HttpUtility.UrlEncode(extra)}&os={os}&debug={debug}")
     End Sub
 
 End Class

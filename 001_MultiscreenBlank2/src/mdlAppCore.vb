@@ -73,7 +73,7 @@ Module mdlAppCore
         'Subdir after\
         Dim thisSubDir As String
         If dirs.Length >= 2 Then
-            thisSubDir = dirs(1) & "\"
+            thisSubDir = "\" & dirs(1) & "\"
         Else
             ' With no subfolder, "\" still separates the folder from the file name.
             thisSubDir = "\"
@@ -107,6 +107,8 @@ Module mdlAppCore
     End Function
 #Region "CatchError"
     Public Function ShowError(ByVal FunctionName As String, ByVal ErrNumber As Integer, ByVal ErrDescription As String, Optional ByVal ModuleName As String = "", Optional ByVal ExtraData As String = "", Optional ByVal NoShow As Boolean = False, Optional ByVal AbortRetryIgnore As Boolean = False) As MsgBoxResult
+        ' NoShow suppresses the dialog and reports Ok, as in the other overload.
+        If NoShow Then Return MsgBoxResult.Ok
         ' The dialog offers only OK. The extra-data paragraph is left out when ExtraData is empty.
         Return MsgBox(("An error occurred in the function """ & FunctionName & """." & vbNewLine & vbNewLine & "Error details: " & ErrDescription & " (" & ErrNumber & ")" & vbNewLine & vbNewLine) & (IIf(ExtraData = "", "", "Extra data: " & ExtraData & vbNewLine & vbNewLine)) & ("Please consult the Multiscreen Blank Help System for more information about this error. If the problem persists, please contact the program vendor."), Critical + MsgBoxStyle.OkOnly, "Error")
     End Function

@@ -57,7 +57,7 @@ Module mdlColor
     Public Sub HSLtoRGB(ByVal Hue As Integer, ByVal Saturation As Integer, ByVal Lightness As Integer, ByRef Red As Integer, ByRef Green As Integer, ByRef Blue As Integer)
         'https://en.wikipedia.org/wiki/HSL_and_HSV#HSL_to_RGB
         Dim H As Double = ToBounds(Hue, 0, 360) / 360     'Convert value to percentage 0 to 1
-        Dim S As Double = ToBounds(Saturation, 1, 256) / 255
+        Dim S As Double = ToBounds(Saturation, 0, 255) / 255
         Dim L As Double = ToBounds(Lightness, 0, 255) / 255
 
         Dim var_R As Double
@@ -65,9 +65,9 @@ Module mdlColor
         Dim var_B As Double
 
         If S = 0 Then
-            var_R = 1     'List percentage
-            var_G = 1
-            var_B = 1
+            var_R = L     'List percentage: a gray has its lightness in each channel
+            var_G = L
+            var_B = L
         Else
             Dim var_2 As Double = IIf(L < 0.5, L * (1 + S), (L + S) - (S * L))
             Dim var_1 As Double = 2 * L - var_2
@@ -419,10 +419,10 @@ Module mdlColor
             ' Each channel is 0 to 255.
             retColor = Color.FromArgb(CInt(Rnd() * 255), CInt(Rnd() * 255), CInt(Rnd() * 255))
         ElseIf ColorStr.ToLower() = "aerobase" Then
-            Dim buffer As Object = My.Computer.Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\DWM").GetValue("ColorizationColor")
+            Dim buffer As Object = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\DWM", "ColorizationColor", Nothing)
             If Not buffer Is Nothing Then
-                ' OR with &HFF000000 forces alpha to 255. CreateSubKey opens the key or creates it
-                ' if absent; with no value, ActiveCaption is used.
+                ' OR with &HFF000000 forces alpha to 255. GetValue opens and closes the key; with no
+                ' key or no value, ActiveCaption is used.
                 retColor = Color.FromArgb(Integer.Parse(CStr(buffer)) Or &HFF000000%)
             Else
                 retColor = SystemColors.ActiveCaption

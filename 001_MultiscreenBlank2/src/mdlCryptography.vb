@@ -25,10 +25,10 @@ Module mdlCryptography
         Try
             Dim hasher As MD5 = MD5.Create()
             Dim md5_byteval() As Byte
-            Dim stream As FileStream = File.OpenRead(Filename)
-            stream.Position = 0
-            md5_byteval = hasher.ComputeHash(stream)
-            stream.Close()
+            Using stream As FileStream = File.OpenRead(Filename)
+                stream.Position = 0
+                md5_byteval = hasher.ComputeHash(stream)
+            End Using
             Return MD5ByteArrayToString(md5_byteval)
         Catch ex As Exception
             ' Any failure to open or read gives an empty string, which never equals the non-empty

@@ -152,6 +152,7 @@ Module mdlFilters
         Dim attr As ImageAttributes = New ImageAttributes()
         attr.SetColorMatrix(cm)
         g.DrawImage(bm, New Rectangle(0, 0, bm.Width, bm.Height), 0, 0, bm.Width, bm.Height, GraphicsUnit.Pixel, attr)
+        attr.Dispose()
     End Sub
 
     Public Sub Grayscale(ByRef bm As Bitmap)
@@ -171,6 +172,7 @@ Module mdlFilters
         Dim attr As ImageAttributes = New ImageAttributes()
         attr.SetColorMatrix(cm)
         g.DrawImage(bm, New Rectangle(0, 0, bm.Width, bm.Height), 0, 0, bm.Width, bm.Height, GraphicsUnit.Pixel, attr)
+        attr.Dispose()
     End Sub
 
     Public Sub DisabledImage(ByRef bm As Bitmap)
@@ -180,7 +182,8 @@ Module mdlFilters
     End Sub
 
     Public Sub DisabledImage(ByRef bm As Bitmap, ByRef g As Graphics)
-        ' Colour passes through unchanged while alpha is scaled by 0.5.
+        ' Colour passes through unchanged while alpha is scaled by 0.5. The half-alpha copy replaces
+        ' the picture, which is cleared first, so an opaque picture becomes half transparent.
         Dim cm As ColorMatrix = New ColorMatrix(New Single()() {New Single() {1.0F, 0, 0, 0, 0},
        New Single() {0, 1.0F, 0, 0, 0},
        New Single() {0, 0, 1.0F, 0, 0},
@@ -188,7 +191,11 @@ Module mdlFilters
        New Single() {0, 0, 0, 0, 1}})
         Dim attr As ImageAttributes = New ImageAttributes()
         attr.SetColorMatrix(cm)
-        g.DrawImage(bm, New Rectangle(0, 0, bm.Width, bm.Height), 0, 0, bm.Width, bm.Height, GraphicsUnit.Pixel, attr)
+        Using Original As New Bitmap(bm)
+            g.Clear(Color.Transparent)
+            g.DrawImage(Original, New Rectangle(0, 0, bm.Width, bm.Height), 0, 0, bm.Width, bm.Height, GraphicsUnit.Pixel, attr)
+        End Using
+        attr.Dispose()
     End Sub
 
     ''' <summary>

@@ -80,10 +80,12 @@ Public Module mdlHelpers
         Using g = Graphics.FromImage(img)
             g.PixelOffsetMode = Drawing2D.PixelOffsetMode.Half
             g.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
-            FillRoundedRectangle(g, New SolidBrush(MonitorIcon.GroupColor(GroupID, False, Blanked)), New Rectangle(0, 0, img.Width, img.Height), 4, Drawing2D.SmoothingMode.HighSpeed)
-            ' The outline is inset one pixel and shrunk by two so the pen stays inside the
-            ' bitmap's edges.
-            DrawRoundedRectangle(g, New Pen(MonitorIcon.GroupColor(GroupID, False, True)), New Rectangle(1, 1, img.Width - 2, img.Height - 2), 4, Drawing2D.SmoothingMode.HighSpeed)
+            Using Fill As New SolidBrush(MonitorIcon.GroupColor(GroupID, False, Blanked)), Outline As New Pen(MonitorIcon.GroupColor(GroupID, False, True))
+                FillRoundedRectangle(g, Fill, New Rectangle(0, 0, img.Width, img.Height), 4, Drawing2D.SmoothingMode.HighSpeed)
+                ' The outline is inset one pixel and shrunk by two so the pen stays inside the
+                ' bitmap's edges.
+                DrawRoundedRectangle(g, Outline, New Rectangle(1, 1, img.Width - 2, img.Height - 2), 4, Drawing2D.SmoothingMode.HighSpeed)
+            End Using
         End Using
         Return img
     End Function
@@ -92,7 +94,9 @@ Public Module mdlHelpers
         Using g = Graphics.FromImage(img)
             g.PixelOffsetMode = Drawing2D.PixelOffsetMode.Half
             g.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
-            FillRoundedRectangle(g, New SolidBrush(Color), New Rectangle(0, 0, img.Width, img.Height), 4, Drawing2D.SmoothingMode.HighSpeed)
+            Using Fill As New SolidBrush(Color)
+                FillRoundedRectangle(g, Fill, New Rectangle(0, 0, img.Width, img.Height), 4, Drawing2D.SmoothingMode.HighSpeed)
+            End Using
             DrawRoundedRectangle(g, If(IsDarkTheme, Pens.White, Pens.Black), New Rectangle(1, 1, img.Width - 2, img.Height - 2), 4, Drawing2D.SmoothingMode.HighSpeed)
         End Using
         Return img
@@ -107,7 +111,9 @@ Public Module mdlHelpers
         Using g = Graphics.FromImage(img)
             g.PixelOffsetMode = Drawing2D.PixelOffsetMode.Half
             g.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
-            FillRoundedRectangle(g, New SolidBrush(col), New Rectangle(0, 0, img.Width, img.Height), 4, Drawing2D.SmoothingMode.HighSpeed)
+            Using Fill As New SolidBrush(col)
+                FillRoundedRectangle(g, Fill, New Rectangle(0, 0, img.Width, img.Height), 4, Drawing2D.SmoothingMode.HighSpeed)
+            End Using
             DrawRoundedRectangle(g, If(IsDarkTheme, Pens.White, Pens.Black), New Rectangle(1, 1, img.Width - 2, img.Height - 2), 4, Drawing2D.SmoothingMode.HighSpeed)
         End Using
         Return img
@@ -138,7 +144,7 @@ Public Module mdlHelpers
     ''' <summary>
     ''' Returns True only when a GET answers with status 200 within 20 seconds. A bad address, a
     ''' timeout, an error status raised as WebException, or a non-HTTP response that fails the cast
-    ''' all give False.
+    ''' all give False. The status is read before the response is closed.
     ''' </summary>
     Public Function PingURL(URL As String) As Boolean
         Try
@@ -148,10 +154,11 @@ Public Module mdlHelpers
             Dim WebResp As System.Net.WebResponse
             WebResp = WebReq.GetResponse
             Dim httpWebResponse As System.Net.HttpWebResponse = CType(WebResp, System.Net.HttpWebResponse)
+            Dim StatusCode As Net.HttpStatusCode = httpWebResponse.StatusCode
             WebResp.Close()
             WebResp = Nothing
             WebReq = Nothing
-            If (httpWebResponse.StatusCode = Net.HttpStatusCode.OK) Then
+            If (StatusCode = Net.HttpStatusCode.OK) Then
                 Return True
             Else
                 Return False

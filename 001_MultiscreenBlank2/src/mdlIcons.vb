@@ -42,7 +42,7 @@ Module mdlIcons
                     Try
                         Icon = My.Resources.ResourceManager.GetObject(IconBaseName & Name)
                         Icon = InvertColors(Icon)
-                        Debugger.Break()
+                        If Debugger.IsAttached Then Debugger.Break()
                     Catch ex As Exception
 
                     End Try

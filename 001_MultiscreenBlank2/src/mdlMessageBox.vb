@@ -39,44 +39,45 @@ Public Module mdlMessageBox
             End Try
         End If
 
-        Dim msg As New frmMessageBox
+        Using msg As New frmMessageBox
 
-        If DoNotShowText <> "" Then msg.chkDoNotShow.Text = DoNotShowText
-        If YesText <> "" Then msg.cmdYes.Text = YesText
-        If NoText <> "" Then msg.cmdNo.Text = NoText
-        If CancelText <> "" Then msg.cmdCancel.Text = CancelText
-        If OKText <> "" Then msg.cmdOK.Text = OKText
-        If AbortText <> "" Then msg.cmdAbort.Text = AbortText
-        If RetryText <> "" Then msg.cmdRetry.Text = RetryText
-        If IgnoreText <> "" Then msg.cmdIgnore.Text = IgnoreText
-        If HelpText <> "" Then msg.cmdHelp.Text = HelpText
+            If DoNotShowText <> "" Then msg.chkDoNotShow.Text = DoNotShowText
+            If YesText <> "" Then msg.cmdYes.Text = YesText
+            If NoText <> "" Then msg.cmdNo.Text = NoText
+            If CancelText <> "" Then msg.cmdCancel.Text = CancelText
+            If OKText <> "" Then msg.cmdOK.Text = OKText
+            If AbortText <> "" Then msg.cmdAbort.Text = AbortText
+            If RetryText <> "" Then msg.cmdRetry.Text = RetryText
+            If IgnoreText <> "" Then msg.cmdIgnore.Text = IgnoreText
+            If HelpText <> "" Then msg.cmdHelp.Text = HelpText
 
-        If DialogTitle = "" Then DialogTitle = mdlVersionInfo.GetAppTitle("", False, "")
+            If DialogTitle = "" Then DialogTitle = mdlVersionInfo.GetAppTitle("", False, "")
 
-        If Owner IsNot Nothing Then
-            If TypeOf Owner Is Form Then
-                Dim frm = CType(Owner, Form)
+            If Owner IsNot Nothing Then
+                If TypeOf Owner Is Form Then
+                    Dim frm = CType(Owner, Form)
 
-                ' The dialog copies TopMost from a topmost owner so it cannot open behind that
-                ' owner.
-                If frm.TopMost Then
-                    msg.TopMost = True
+                    ' The dialog copies TopMost from a topmost owner so it cannot open behind that
+                    ' owner.
+                    If frm.TopMost Then
+                        msg.TopMost = True
+                    End If
                 End If
             End If
-        End If
 
-        msg.ShowDialog(Owner, DialogTitle, MessageTitle, MessageText, Buttons, DefaultButton, CanDisable, DisableDefaultState, IconIndex, CustomIcon)
+            msg.ShowDialog(Owner, DialogTitle, MessageTitle, MessageText, Buttons, DefaultButton, CanDisable, DisableDefaultState, IconIndex, CustomIcon)
 
-        Try
-            ' The flag is stored only under a non-empty identifier. A write failure still lets the
-            ' result be returned.
-            If msg.chkDoNotShow.Checked And DialogIdentifier <> "" Then
-                mdlHelpers.Config.WriteBoolean("SuppressDialogs", DialogIdentifier, True)
-            End If
-        Catch
-        End Try
+            Try
+                ' The flag is stored only under a non-empty identifier. A write failure still lets the
+                ' result be returned.
+                If msg.chkDoNotShow.Checked And DialogIdentifier <> "" Then
+                    mdlHelpers.Config.WriteBoolean("SuppressDialogs", DialogIdentifier, True)
+                End If
+            Catch
+            End Try
 
-        Return msg.DialogResult
+            Return msg.DialogResult
+        End Using
     End Function
     ''' <summary>
     ''' OK returns the text, which may be blank. When blank text is allowed, cancel throws
@@ -92,19 +93,20 @@ Public Module mdlMessageBox
                         Optional ByVal AcceptButtonText As String = "", _
                         Optional ByVal CancelButtonText As String = "") As String
 
-        Dim inp As New frmInputBox
+        Using inp As New frmInputBox
 
-        inp.ShowDialog(Prompt, DialogTitle, DefaultText, AllowExpand, MultiLine, AllowBlankText, AcceptButtonText, CancelButtonText)
+            inp.ShowDialog(Prompt, DialogTitle, DefaultText, AllowExpand, MultiLine, AllowBlankText, AcceptButtonText, CancelButtonText)
 
-        If inp.DialogResult = DialogResult.OK Then
-            Return inp.txtInput.Text
-        Else
-            If AllowBlankText Then
-                Throw New DialogCanceledException()
+            If inp.DialogResult = DialogResult.OK Then
+                Return inp.txtInput.Text
             Else
-                Return ""
+                If AllowBlankText Then
+                    Throw New DialogCanceledException()
+                Else
+                    Return ""
+                End If
             End If
-        End If
+        End Using
     End Function
     ''' <summary>
     ''' This overload has the same shape as MsgBox and passes no identifier, so its dialogs are

@@ -145,7 +145,7 @@ Module mdlOSAwareness
     End Function
 
     ''' <summary>
-    ''' True only for 10.0 with product build 22621 or higher. A failed read counts as False, so
+    ''' True only for 10.0 with product build 22000 or higher. A failed read counts as False, so
     ''' callers fall back to pre-11 behavior.
     ''' </summary>
     Public Function IsWin11OrNewer() As Boolean
@@ -154,7 +154,7 @@ Module mdlOSAwareness
             Dim major = fv.ProductMajorPart
             Dim minor = fv.ProductMinorPart
             Dim build = fv.ProductBuildPart
-            If major = 10 AndAlso minor = 0 AndAlso build >= 22621 Then
+            If major = 10 AndAlso minor = 0 AndAlso build >= 22000 Then
                 Return True
             End If
         Catch ex As Exception

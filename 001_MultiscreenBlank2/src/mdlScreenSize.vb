@@ -87,7 +87,7 @@ Module mdlScreenSize
         Dim side = CreateDC(Nothing, DeviceName, Nothing, IntPtr.Zero)
         Dim w = GetDeviceCaps(side, 118)
         Dim h = GetDeviceCaps(side, 117)
-        ReleaseDC(IntPtr.Zero, side)
+        DeleteDC(side)
         res = New Size(w, h)
         Return res
     End Function
@@ -106,7 +106,7 @@ Module mdlScreenSize
         Dim physheight = GetDeviceCaps(side, 10)
         Dim dpix As Single = ((w / physwidth) * 96)
         Dim dpiy As Single = ((h / physheight) * 96)
-        ReleaseDC(IntPtr.Zero, side)
+        DeleteDC(side)
         DPI = New SizeF(dpix, dpiy)
         Return DPI
     End Function

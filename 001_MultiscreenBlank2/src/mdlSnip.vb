@@ -88,18 +88,19 @@ Friend Module mdlSnip
         End If
 
         'Dialog stuff
-        Dim frm As New frmSnip
-        frm.SourceImage = Snip
-        frm.SourceBounds = bnds
-        frm.Location = bnds.Location
-        frm.Size = bnds.Size
-        frm.ShowDialog()
-        If frm.DialogResult = DialogResult.OK Then
-            SnippedBounds = frm.SelectionRectangle
-            Return frm.ClippedImage
-        Else
-            Return Nothing
-        End If
+        Using frm As New frmSnip
+            frm.SourceImage = Snip
+            frm.SourceBounds = bnds
+            frm.Location = bnds.Location
+            frm.Size = bnds.Size
+            frm.ShowDialog()
+            If frm.DialogResult = DialogResult.OK Then
+                SnippedBounds = frm.SelectionRectangle
+                Return frm.ClippedImage
+            Else
+                Return Nothing
+            End If
+        End Using
     End Function
 
 End Module

@@ -20,12 +20,14 @@ Module mdlTheme
                 ' Registry.GetValue returns Nothing when the key itself is missing, and
                 ' CInt(Nothing) is 0, which would read as dark. Checking for the key first keeps
                 ' the result light.
-                If My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Themes\Personalize") IsNot Nothing Then
-                    AppsUseLightTheme = CInt(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Themes\Personalize", "AppsUseLightTheme", "1"))
-                    If AppsUseLightTheme = 0 Then
-                        GetDarkThemeSetting = True
+                Using Personalize = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Themes\Personalize")
+                    If Personalize IsNot Nothing Then
+                        AppsUseLightTheme = CInt(Personalize.GetValue("AppsUseLightTheme", "1"))
+                        If AppsUseLightTheme = 0 Then
+                            GetDarkThemeSetting = True
+                        End If
                     End If
-                End If
+                End Using
         End Select
     End Function
 

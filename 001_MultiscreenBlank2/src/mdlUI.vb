@@ -32,7 +32,9 @@ Public Module mdlUI
             sf.LineAlignment = StringAlignment.Center
             sf.Alignment = StringAlignment.Center
 
-            g.DrawString(btn.Text.Replace("&", ""), finalfont, New SolidBrush(finalfore), btn.ClientRectangle, sf)
+            Using TextBrush As New SolidBrush(finalfore)
+                g.DrawString(btn.Text.Replace("&", ""), finalfont, TextBrush, btn.ClientRectangle, sf)
+            End Using
         End Using
     End Sub
 
@@ -84,7 +86,9 @@ Public Module mdlUI
 
             ' DrawString draws "&" literally here, so mnemonic markers are removed, and with them
             ' every ampersand.
-            g.DrawString(btn.Text.Replace("&", ""), finalfont, New SolidBrush(finalfore), btn.ClientRectangle, sf)
+            Using TextBrush As New SolidBrush(finalfore)
+                g.DrawString(btn.Text.Replace("&", ""), finalfont, TextBrush, btn.ClientRectangle, sf)
+            End Using
         End Using
     End Sub
 

@@ -132,10 +132,10 @@ Module mdlUpdateInstaller
             Catch ex As Exception
                 LastUpdateFailReason = ex.Message
                 mdlUpdater.UpdateNotifier.SetUpdateStatus(AppUpdateStatus.DownloadFailed, updateData)
-            End Try
 
-            ' Clear web client reference
-            activeClient = Nothing
+                ' Clear web client reference: no download runs. A running one keeps it for CancelCurrentDownload.
+                activeClient = Nothing
+            End Try
 
         Catch ex As Exception
             LastUpdateFailReason = ex.Message
@@ -163,6 +163,7 @@ Module mdlUpdateInstaller
         ' Clear downloading file data
         DownloadInProgressUpdateData = Nothing
         DownloadInProgressPath = ""
+        activeClient = Nothing
 
         ' Smartly check for cancellations
         If e.Cancelled Or _lastDownloadCanceled Then
@@ -178,6 +179,13 @@ Module mdlUpdateInstaller
             mdlUpdater.UpdateNotifier.SetUpdateStatus(AppUpdateStatus.NoUpdate, Nothing)
 
             ' No update to the current version is available for download
+            Return
+        End If
+
+        ' A download that failed (network or server error) is reported as such, whatever the validation
+        If e.Error IsNot Nothing Then
+            LastUpdateFailReason = e.Error.Message
+            mdlUpdater.UpdateNotifier.SetUpdateStatus(AppUpdateStatus.DownloadFailed, updateData)
             Return
         End If
 
@@ -241,7 +249,7 @@ Module mdlUpdateInstaller
     ''' </remarks>
     Public Function IsUpdatePending() As Boolean
         Dim uData As ProductUpdateData = GetPendingUpdateInfo()
-        Return uData.UpdateAvailable
+        Return uData.UpdateAvailable AndAlso Not uData.UpdateFailedRepeatedly
     End Function
 
     ''' <summary>
@@ -412,6 +420,8 @@ Module mdlUpdateInstaller
         Dim updateini As New INIFile(GetUserFilePath("Update", "update.ini", True, True), True)
         Dim rptval As Integer = updateini.GetInteger("MultiscreenBlank", "InstallAttemptCount", 0)
         updateini.WriteInteger("MultiscreenBlank", "InstallAttemptCount", rptval + 1)
+        ' The helper checks the payload's hash again before running it, unless unverified files are allowed.
+        updateini.WriteBoolean("MultiscreenBlank", "SkipValidation", Config.GetBoolean("Updater", "SkipValidation", False))
         updateini.Save(ConfigFileFormat.Sectioned, 1)
 
         ' Start installer for setup

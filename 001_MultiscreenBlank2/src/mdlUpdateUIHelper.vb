@@ -22,7 +22,7 @@ Module mdlUpdateUIHelper
                 mnuUpdate.BackColor = Color.PaleGreen
                 mnuUpdate.ForeColor = Color.Green
             ' These fixed colours differ from GetUpdateColor for failed and ReadyToInstall states.
-            Case AppUpdateStatus.DownloadFailed
+            Case AppUpdateStatus.DownloadFailed, AppUpdateStatus.CheckFailed
                 mnuUpdate.BackColor = Color.Red
                 mnuUpdate.ForeColor = Color.White
             Case AppUpdateStatus.ReadyToInstall
@@ -60,6 +60,7 @@ Module mdlUpdateUIHelper
         Select Case Status
             Case AppUpdateStatus.NoUpdate : Return "No update available"
             Case AppUpdateStatus.CheckInProgress : Return "Checking for updates"
+            Case AppUpdateStatus.CheckFailed : Return "Update check failed"
             Case AppUpdateStatus.AvailableToDownload : Return "Ready to download"
             Case AppUpdateStatus.DownloadInProgress : Return "Downloading update"
             Case AppUpdateStatus.DownloadFailed : Return "Download failed"
@@ -69,10 +70,12 @@ Module mdlUpdateUIHelper
     End Function
 
     Public Sub ShowUpdateUI()
-        ' Uses the default form instance, so repeated calls reuse one window owned by frmMain.
-        frmUpdateWeb.Show(frmMain)
+        ' Uses the default form instance, so repeated calls reuse one window owned by frmMain: an open
+        ' one is brought to the front, as Show would throw for a visible form.
         If frmUpdateWeb.Visible Then
             frmUpdateWeb.BringToFront()
+        Else
+            frmUpdateWeb.Show(frmMain)
         End If
     End Sub
 End Module

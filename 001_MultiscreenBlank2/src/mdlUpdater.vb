@@ -115,7 +115,7 @@ Public Module mdlUpdater
         Dim lastcheck_str As String = Config.GetString("Updater", "LastCheck", "")
         Dim lastcheck As DateTime
         ' If conversion fails, set last check to 01/01/0001 (low enough to check always)
-        If Not DateTime.TryParse(lastcheck_str, lastcheck) Then
+        If Not DateTime.TryParseExact(lastcheck_str, "MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.None, lastcheck) Then
             lastcheck = New DateTime(0)
         End If
 
@@ -161,7 +161,7 @@ Public Module mdlUpdater
     ''' Sets that an update check was performed at the current time.
     ''' </summary>
     Public Sub SetUpdateLastCheck()
-        Config.WriteString("Updater", "LastCheck", Today.ToString("MM/dd/yyyy"))
+        Config.WriteString("Updater", "LastCheck", Today.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture))
     End Sub
 
     Public Sub SetUpdateSkipVersion(version As String)
@@ -292,6 +292,8 @@ Public Module mdlUpdater
     Private Sub WebClientUpdateStringComplete(sender As Object, e As DownloadStringCompletedEventArgs)
         ' Catch the update information
         If Not e.Error Is Nothing Then
+            ' An earlier failure's reason does not stand for this one
+            LastUpdateFailReason = ""
             Try
                 If TypeOf e.Error Is WebException Then
                     Using errReader = New StreamReader(CType(e.Error, WebException).Response.GetResponseStream())

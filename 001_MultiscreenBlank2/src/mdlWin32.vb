@@ -117,7 +117,7 @@ Module mdlWin32
     End Enum
 
     <DllImport("user32.dll")>
-    Public Function SetWindowCompositionAttribute(ByVal hWnd As IntPtr, ByVal data As mdlWin32.WindowCompositionAttributeData) As Integer
+    Public Function SetWindowCompositionAttribute(ByVal hWnd As IntPtr, ByRef data As mdlWin32.WindowCompositionAttributeData) As Integer
     End Function
 
     ''' <summary>
@@ -369,7 +369,7 @@ Module mdlWin32
                                     ' Screen pixels go in first, so DrawIconEx applies the
                                     ' cursor's mask against real background instead of an empty
                                     ' bitmap.
-                                    BitBlt(pHDC, 0, 0, fullImage.Width, fullImage.Height, desktopDC, point.X + 3, point.Y + 3, CopyPixelOperation.SourceCopy)
+                                    BitBlt(pHDC, 0, 0, fullImage.Width, fullImage.Height, desktopDC, point.X, point.Y, CopyPixelOperation.SourceCopy)
                                     DrawIconEx(pHDC, 0, 0, pci.hCursor, 0, 0, 0, IntPtr.Zero, DI_NORMAL)
                                     ' The HDC has to be released before the Graphics object is
                                     ' disposed.
