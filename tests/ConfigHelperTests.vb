@@ -5,10 +5,7 @@ Public Class ConfigHelperTests
         Dim installer = Path.Combine(dir, "setup", "Installer.exe")
         Directory.CreateDirectory(Path.GetDirectoryName(installer))
         File.Copy(Path.Combine(StubsDir, "Installer.exe"), installer)
-        Using md5 = Security.Cryptography.MD5.Create()
-            If Hash Is Nothing Then Hash = BitConverter.ToString(md5.ComputeHash(File.ReadAllBytes(installer))).Replace("-", "")
-        End Using
-        File.WriteAllText(Path.Combine(dir, "update.ini"), "[Update]" & vbCrLf & "Filename=" & installer & vbCrLf & "SetupCommandLineArgs=/verysilent /exitcode:" & exitCode & vbCrLf & "Hash=" & Hash & vbCrLf & Extra)
+        File.WriteAllText(Path.Combine(dir, "update.ini"), "[Update]" & vbCrLf & "Filename=" & installer & vbCrLf & "SetupCommandLineArgs=/verysilent /exitcode:" & exitCode & vbCrLf & "Hash=" & If(Hash, Md5Of(installer)) & vbCrLf & Extra)
         Return Path.Combine(dir, "setup", "installer.log")
     End Function
 

@@ -68,6 +68,13 @@ Module Helpers
         Loop
     End Function
 
+    'A file's MD5 in lower-case hex, as the update server sends it.
+    Public Function Md5Of(file As String) As String
+        Using md5 = Security.Cryptography.MD5.Create()
+            Return BitConverter.ToString(md5.ComputeHash(IO.File.ReadAllBytes(file))).Replace("-", "").ToLower()
+        End Using
+    End Function
+
     'Waits up to a few seconds for a file that another process writes.
     Public Function WaitForFile(file As String) As String
         Dim watch = Stopwatch.StartNew()

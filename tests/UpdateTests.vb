@@ -40,9 +40,7 @@ Public Class UpdateTests
         Using run As New ProgramRun(Ini:=UpdaterIni(Port, 2)) 'download, don't install
             Dim UpdateIni = WaitForFile(Path.Combine(UpdateDir, "update.ini"))
             Assert.Contains("Version = ""2.0.0""", UpdateIni)
-            Using md5 = Security.Cryptography.MD5.Create()
-                Assert.Contains("Hash = """ & BitConverter.ToString(md5.ComputeHash(File.ReadAllBytes(Path.Combine(UpdateDir, "setup.exe")))).Replace("-", "").ToLower() & """", UpdateIni)
-            End Using
+            Assert.Contains("Hash = """ & Md5Of(Path.Combine(UpdateDir, "setup.exe")) & """", UpdateIni)
         End Using
         'Installed at the next start: the program hands over to MultiscreenBlank2Config.exe /update and ends.
         Using Install As New ProgramRun(Ini:=UpdaterIni(Port, 3), Wait:=False)

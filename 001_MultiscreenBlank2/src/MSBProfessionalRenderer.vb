@@ -35,8 +35,6 @@ Public Class MSBProfessionalRenderer
 
         End If
         ForegroundPenDisabled = New Pen(Color.FromArgb(128, 128, 128), 1)
-        ' RenderItemText is raised from the base OnRenderItemText alone, which the handler calls, so the handler is called from the override below.
-        RemoveHandler Me.RenderItemText, AddressOf DarkToolStripProfessionalRenderer_RenderItemText
     End Sub
 
     Protected Overrides Sub OnRenderArrow(ByVal e As System.Windows.Forms.ToolStripArrowRenderEventArgs)
@@ -69,11 +67,12 @@ Public Class MSBProfessionalRenderer
     End Sub
 
     Protected Overrides Sub OnRenderItemText(ByVal e As System.Windows.Forms.ToolStripItemTextRenderEventArgs)
-        ' The DarkToolStripProfessionalRenderer_RenderItemText handler sets the colour and draws the text through the base method.
+        ' The DarkToolStripProfessionalRenderer_RenderItemText handler sets the colour and draws the text through the base method,
+        ' which raises RenderItemText: the handler is called from here and not joined to that event.
         DarkToolStripProfessionalRenderer_RenderItemText(Me, e)
     End Sub
 
-    Private Sub DarkToolStripProfessionalRenderer_RenderItemText(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemTextRenderEventArgs) Handles Me.RenderItemText
+    Private Sub DarkToolStripProfessionalRenderer_RenderItemText(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemTextRenderEventArgs)
         ' Only items left at the default Control back colour take the contrast colour.
         If e.Item.BackColor = SystemColors.Control Then
             e.TextColor = ForegroundPen.Color

@@ -163,15 +163,11 @@ Module mdlUpdateInstaller
         ' Clear downloading file data
         DownloadInProgressUpdateData = Nothing
         DownloadInProgressPath = ""
+        ' Get rid of web client worker
         activeClient = Nothing
 
         ' Smartly check for cancellations
         If e.Cancelled Or _lastDownloadCanceled Then
-            ' Try get rid of web client worker
-            If Not activeClient Is Nothing Then
-                activeClient = Nothing
-            End If
-
             ' Make sure downloaded update files are deleted when canceling
             CleanUpUpdateFiles()
 
