@@ -99,9 +99,8 @@ Public Class IniFile
                 ' Escape special characters
                 value = value.Replace("\", "\\").Replace(vbNewLine, "\n").Replace(vbTab, "\t")
                 ' If this value isn't a number or a keyword, surround with quotes to indicate it is a string
-                Dim test As String = value
                 Dim dTest As Double = 0
-                If Not Double.TryParse(test, dTest) AndAlso value.ToLower <> "true" AndAlso value.ToLower <> "false" AndAlso value.ToLower <> "null" Then value = """" & value & """"
+                If Not Double.TryParse(value, dTest) AndAlso value.ToLower <> "true" AndAlso value.ToLower <> "false" AndAlso value.ToLower <> "null" Then value = """" & value & """"
             End If
             Select Case FileFormat
                 Case ConfigFileFormat.Legacy : fWriter.WriteLine(rawKey & "=" & value)
@@ -137,17 +136,13 @@ Public Class IniFile
         End If
     End Sub
     Public Function GetString(ByVal Section As String, ByVal Key As String, ByVal [Default] As String) As String
-        Dim Value As String = _GetValue(Section, Key, [Default])
-        Return Value
+        Return _GetValue(Section, Key, [Default])
     End Function
     Public Function GetInteger(ByVal Section As String, ByVal Key As String, ByVal [Default] As Integer) As Integer
-        Dim Value As String = _GetValue(Section, Key, [Default])
-        Return [Convert].ToInt32(Value)
+        Return [Convert].ToInt32(_GetValue(Section, Key, [Default]))
     End Function
     Public Function GetBoolean(ByVal Section As String, ByVal Key As String, ByVal [Default] As Boolean) As Boolean
-        Dim Value As String = _GetValue(Section, Key, [Default])
-        Dim retVal As Boolean = StringToBool(Value)
-        Return retVal
+        Return StringToBool(_GetValue(Section, Key, [Default]))
     End Function
     Public Sub WriteString(ByVal Section As String, ByVal Key As String, ByVal Value As String)
         _SetValue(Section, Key, Value)

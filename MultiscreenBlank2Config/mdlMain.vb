@@ -31,7 +31,7 @@ Module mdlMain
                     psi.UseShellExecute = True
                     psi.WorkingDirectory = My.Application.Info.DirectoryPath
                     psi.FileName = Path.Combine(My.Application.Info.DirectoryPath, "MultiscreenBlank2.exe")
-                    Dim p As Process = Process.Start(psi)
+                    Process.Start(psi)
                 Case "/optimize", "/optimizeall", "/optimizequeue", "/optimizeallqueue"
                     frmSplash.Show()
                     frmSplash.Refresh()
