@@ -67,12 +67,12 @@ Public Class MSBProfessionalRenderer
     End Sub
 
     Protected Overrides Sub OnRenderItemText(ByVal e As System.Windows.Forms.ToolStripItemTextRenderEventArgs)
-        ' The DarkToolStripProfessionalRenderer_RenderItemText handler sets the colour and draws the text through the base method,
+        ' MSBProfessionalRenderer_RenderItemText sets the colour and draws the text through the base method,
         ' which raises RenderItemText: the handler is called from here and not joined to that event.
-        DarkToolStripProfessionalRenderer_RenderItemText(Me, e)
+        MSBProfessionalRenderer_RenderItemText(Me, e)
     End Sub
 
-    Private Sub DarkToolStripProfessionalRenderer_RenderItemText(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemTextRenderEventArgs)
+    Private Sub MSBProfessionalRenderer_RenderItemText(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemTextRenderEventArgs)
         ' Only items left at the default Control back colour take the contrast colour.
         If e.Item.BackColor = SystemColors.Control Then
             e.TextColor = ForegroundPen.Color

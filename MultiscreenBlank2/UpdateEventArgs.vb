@@ -1,5 +1,5 @@
 ''' <summary>
-''' Passes the new update status to UpdateStatuseChanged handlers.
+''' Passes the new update status to UpdateStatusChanged handlers.
 ''' </summary>
 Public Class UpdateEventArgs
     Inherits EventArgs

@@ -4,7 +4,7 @@ Public Class UpdateNotifier
     ''' Declared as EventArgs but always raised with UpdateEventArgs, so handlers cast e to read
     ''' Status.
     ''' </summary>
-    Public Event UpdateStatuseChanged(sender As Object, e As EventArgs)
+    Public Event UpdateStatusChanged(sender As Object, e As EventArgs)
     Public Event DownloadProgressChanged(sender As Object, e As Net.DownloadProgressChangedEventArgs)
     Public DownloadProgress As Integer
     Public UpdateData As ProductUpdateData
@@ -16,7 +16,7 @@ Public Class UpdateNotifier
         If Status = AppUpdateStatus.NoUpdate Then UpdateData = Nothing
         If Data IsNot Nothing Then UpdateData = Data
         ' Raised after the fields change, so handlers calling GetUpdateStatus see the new state.
-        RaiseEvent UpdateStatuseChanged(Me, New UpdateEventArgs(Status))
+        RaiseEvent UpdateStatusChanged(Me, New UpdateEventArgs(Status))
     End Sub
 
     Public Function GetUpdateStatus() As AppUpdateStatus

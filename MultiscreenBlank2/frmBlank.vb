@@ -111,18 +111,18 @@ Public Class frmBlank
         Me.AnimationInProgress = True
 
         Me.Duration = Config.GetInteger("General", "Duration", 500)
-        Dim intOrigOpacity As Double = Me.Opacity
+        Dim StartOpacity As Double = Me.Opacity
         Dim sw As New Stopwatch
         sw.Start()
-        Dim dou As Double = 1
+        Dim NewOpacity As Double = 1
         ' This busy loop holds the UI thread until the fade ends, raising BlankStateChanging on
         ' every pass.
-        While dou > 0
+        While NewOpacity > 0
             ' The fade starts from the current opacity and runs for Duration ms scaled to that
             ' start. For a start of 0.8 and a Duration of 500, opacity is 0.8 at 0 ms, 0.3 at 250
             ' ms and 0 at 400 ms. A form still at opacity 0 ends on the first pass.
-            dou = 1 - Math.Min(1 - intOrigOpacity + (sw.ElapsedMilliseconds / Me.Duration), 1)
-            Me.Opacity = dou
+            NewOpacity = 1 - Math.Min(1 - StartOpacity + (sw.ElapsedMilliseconds / Me.Duration), 1)
+            Me.Opacity = NewOpacity
             RaiseEvent BlankStateChanging(Me, New EventArgs())
         End While
         Me.Visible = False
@@ -185,17 +185,17 @@ Public Class frmBlank
     End Sub
 
     Private Sub mnuContextConvertToScrap_Click(sender As Object, e As EventArgs) Handles mnuContextConvertToScrap.Click
-        Dim th As New frmScrap()
-        th.StartSize = Me.Size
-        th.StartPosition = FormStartPosition.Manual
-        th.Location = Me.Location
-        th.BackColor = Me.BackColor
+        Dim Scrap As New frmScrap()
+        Scrap.StartSize = Me.Size
+        Scrap.StartPosition = FormStartPosition.Manual
+        Scrap.Location = Me.Location
+        Scrap.BackColor = Me.BackColor
         ' One ID per monitor, built from its index.
-        th.ID = "blankscreen" & CStr(Me.MonitorIndex)
+        Scrap.ID = "blankscreen" & CStr(Me.MonitorIndex)
         If Not Me.Opacity = -1 Then
-            th.Opacity = Me.Opacity
+            Scrap.Opacity = Me.Opacity
         End If
-        th.Show()
+        Scrap.Show()
         ' The scrap is shown first, then this overlay fades out behind it.
         Me.Reveal()
     End Sub

@@ -790,21 +790,21 @@ Partial Public Class frmMain
             ' end.
             If ActionString = "/toggleany" Or ActionString = "/toggleall" Then
                 'Check if any or all monitors are currently blank
-                Dim NoBlankMonitors As Boolean = False
+                Dim AnyBlankMonitors As Boolean = False
                 Dim AllBlankMonitors As Boolean = True
                 For Each ThisIcon In BlankMonitorsList
                     If ThisIcon.State = MonitorState.Blank Then
-                        NoBlankMonitors = True
+                        AnyBlankMonitors = True
                     Else
                         AllBlankMonitors = False
                     End If
                 Next
                 'Update the action
                 If ActionString = "/toggleany" Then
-                    ' NoBlankMonitors is True when at least one listed monitor is blank.
+                    ' AnyBlankMonitors is True when at least one listed monitor is blank.
                     ' /toggleany therefore reveals if any is blank and blanks only when none are;
                     ' an empty list blanks.
-                    If NoBlankMonitors Then
+                    If AnyBlankMonitors Then
                         ActionString = "/reveal"
                     Else
                         ActionString = "/blank"
@@ -1804,9 +1804,9 @@ Partial Public Class frmMain
     ''' <summary>
     ''' The update status, in the link, the checking label, the tray's install item and its dot.
     ''' </summary>
-    Private Sub UpdateNotifier_UpdateStatuseChanged(sender As Object, e As EventArgs) Handles UpdateNotifier.UpdateStatuseChanged
+    Private Sub UpdateNotifier_UpdateStatusChanged(sender As Object, e As EventArgs) Handles UpdateNotifier.UpdateStatusChanged
         If InvokeRequired Then
-            BeginInvoke(Sub() UpdateNotifier_UpdateStatuseChanged(sender, e))
+            BeginInvoke(Sub() UpdateNotifier_UpdateStatusChanged(sender, e))
             Exit Sub
         End If
         Dim Status As AppUpdateStatus = CType(e, UpdateEventArgs).Status

@@ -103,11 +103,11 @@ Public Class frmMessageBox
         g.Dispose()
         Dim messageWidth As Integer = Math.Max(TextRenderer.MeasureText(txtMessageTitle.Text, txtMessageTitle.Font).Width, TextRenderer.MeasureText(txtMessageBody.Text, txtMessageBody.Font).Width)
 
-        Dim tmpWidth As Integer = txtMessageBody.Left + messageWidth + dlgSpace
-        ' tmpHeight holds a width: the counted button widths with 8 px gaps, plus the checkbox's
-        ' right edge when it is shown, plus dlgSpace.
-        Dim tmpHeight As Integer = ChildButtonWidth + IIf(CanDisable, chkDoNotShow.Width + chkDoNotShow.Left, 0) + dlgSpace
-        Dim tmpClientWidth As Integer = Max(tmpWidth, tmpHeight)
+        Dim textWidth As Integer = txtMessageBody.Left + messageWidth + dlgSpace
+        ' The counted button widths with 8 px gaps, plus the checkbox's right edge when it is shown,
+        ' plus dlgSpace.
+        Dim buttonsWidth As Integer = ChildButtonWidth + IIf(CanDisable, chkDoNotShow.Width + chkDoNotShow.Left, 0) + dlgSpace
+        Dim tmpClientWidth As Integer = Max(textWidth, buttonsWidth)
 
         'max width = 8" * 96dpi = 768
         tmpClientWidth = Math.Min(tmpClientWidth, Math.Min(768, Screen.FromHandle(Me.Handle).WorkingArea.Width - (Me.Width - Me.ClientSize.Width)))

@@ -254,7 +254,7 @@ Partial Public Class frmMirror
     Private IsDown As Boolean = False
     Private relX, relY As Integer
 
-    Private Sub frmScrap_MouseDown(sender As Object, e As MouseEventArgs) Handles MyBase.MouseDown
+    Private Sub frmMirror_MouseDown(sender As Object, e As MouseEventArgs) Handles MyBase.MouseDown
         ' Dragging by the body only works in borderless mode; otherwise the title bar is used.
         If Not Borderless Then Exit Sub
         If e.Button = MouseButtons.Left Then
@@ -308,7 +308,7 @@ Partial Public Class frmMirror
 
 #Region "Movement"
 
-    Private Sub frmSelectRegion_KeyUp(sender As Object, e As KeyEventArgs) Handles Me.KeyUp
+    Private Sub frmMirror_KeyUp(sender As Object, e As KeyEventArgs) Handles Me.KeyUp
 
         Select Case e.KeyCode
             Case Keys.Left
@@ -466,7 +466,7 @@ Partial Public Class frmMirror
 
         Using g = Graphics.FromImage(bm)
 
-            CopyFromScreeng(
+            CopyFromScreen(
                 g,
                 PhysicalBounds.Location,
                 New Point(0, 0),
@@ -652,17 +652,17 @@ Partial Public Class frmMirror
 
         Dim Result As Bitmap = Nothing
         Dim iconHandle As IntPtr
-        Dim newIcon As New CURSORINFO
+        Dim pci As New CURSORINFO
         ' GetCursorInfo requires cbSize to be set to the structure's size before the call.
-        newIcon.cbSize = Marshal.SizeOf(newIcon)
+        pci.cbSize = Marshal.SizeOf(pci)
 
-        If GetCursorInfo(newIcon) Then
-            If newIcon.flags = 1 Then 'Cursor is showing
-                iconHandle = CopyIcon(newIcon.hCursor)
-                Dim newIconInfo As ICONINFO
-                If GetIconInfo(iconHandle, newIconInfo) Then
-                    x = newIcon.ptScreenPos.x - newIconInfo.xHotspot
-                    y = newIcon.ptScreenPos.y - newIconInfo.yHotspot
+        If GetCursorInfo(pci) Then
+            If pci.flags = 1 Then 'Cursor is showing
+                iconHandle = CopyIcon(pci.hCursor)
+                Dim cursorIconInfo As ICONINFO
+                If GetIconInfo(iconHandle, cursorIconInfo) Then
+                    x = pci.ptScreenPos.x - cursorIconInfo.xHotspot
+                    y = pci.ptScreenPos.y - cursorIconInfo.yHotspot
                     Dim icn As Icon = Icon.FromHandle(iconHandle)
                     If icn Is Nothing Then Return Nothing
                     Try
@@ -671,9 +671,9 @@ Partial Public Class frmMirror
                     End Try
                 End If
                 DestroyIcon(iconHandle)
-                DeleteObject(newIconInfo.hbmColor)
-                DeleteObject(newIconInfo.hbmMask)
-                DestroyIcon(newIcon.hCursor)
+                DeleteObject(cursorIconInfo.hbmColor)
+                DeleteObject(cursorIconInfo.hbmMask)
+                DestroyIcon(pci.hCursor)
             End If
         End If
         Return Result
@@ -902,11 +902,11 @@ Partial Public Class frmMirror
 
     Private Sub mnuContextBackColor_Click(sender As Object, e As EventArgs) Handles mnuContextBackColor.Click
 
-        Dim cdFore As New ColorDialog
-        cdFore.FullOpen = True
-        cdFore.Color = BackColor
-        If cdFore.ShowDialog() = DialogResult.OK Then
-            BackColor = cdFore.Color
+        Dim cd As New ColorDialog
+        cd.FullOpen = True
+        cd.Color = BackColor
+        If cd.ShowDialog() = DialogResult.OK Then
+            BackColor = cd.Color
             mnuContextBackColor.Image = ColorImage(BackColor, New Size(16 * FormScaleFactor.Width, 16 * FormScaleFactor.Height))
         End If
 

@@ -28,7 +28,7 @@ Public Class frmScrap
 
     End Sub
 
-    Private Sub Form1_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub frmScrap_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
 
     End Sub
 
@@ -93,11 +93,11 @@ Public Class frmScrap
         mnuImageCopy.Image = MultiscreenBlank2.GetIcon("copy", IconDimensions, MultiscreenBlank2.IsDarkTheme, False)
     End Sub
 
-    Private Sub Form1_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.LostFocus
+    Private Sub frmScrap_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.LostFocus
 
     End Sub
 
-    Private Sub Form1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
+    Private Sub frmScrap_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
             IsDown = True
             relX = e.X
@@ -113,7 +113,7 @@ Public Class frmScrap
 
     End Sub
 
-    Private Sub Form1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
+    Private Sub frmScrap_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
         If IsDown Then
             ' e.X is relative to the form, which has already moved. Adding e.X - relX keeps the
             ' grabbed point under the cursor. Example: grabbed at x=10 and now at 15 moves the
@@ -126,7 +126,7 @@ Public Class frmScrap
     ''' <summary>
     ''' After every drag the stacking is reapplied. Normal leaves the z-order as it is.
     ''' </summary>
-    Private Sub Form1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
+    Private Sub frmScrap_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
         IsDown = False
 
         Select Case Position
@@ -185,7 +185,7 @@ Public Class frmScrap
         Me.Size = StartSize
     End Sub
 
-    Private Sub ContextMenuStrip1_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles mnuContext.Opening
+    Private Sub mnuContext_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles mnuContext.Opening
         ' Re-evaluated each time the menu opens, since the image can change between openings.
         mnuImageSaveAs.Enabled = Me.BackgroundImage IsNot Nothing
         mnuImageCopy.Enabled = mnuImageSaveAs.Enabled
@@ -274,7 +274,7 @@ Public Class frmScrap
         SizeDown = Compass.Unknown
     End Sub
 
-    Private Sub AddNewToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuContextNewScrap.Click
+    Private Sub mnuContextNewScrap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuContextNewScrap.Click
         Dim f As New frmScrap
         f.Show()
     End Sub
@@ -291,22 +291,22 @@ Public Class frmScrap
     ''' of delta size. The lower clamp of 0.1 keeps the panel from becoming fully invisible.
     ''' </summary>
     Private Sub frmScrap_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseWheel
-        Dim newo As Double = Me.Opacity
+        Dim NewOpacity As Double = Me.Opacity
         If e.Delta < 0 Then
-            newo = newo + 0.01
+            NewOpacity = NewOpacity + 0.01
         Else
-            newo = newo - 0.01
+            NewOpacity = NewOpacity - 0.01
         End If
-        If newo > 1 Then newo = 1
-        If newo < 0.1 Then newo = 0.1
-        Me.Opacity = newo
+        If NewOpacity > 1 Then NewOpacity = 1
+        If NewOpacity < 0.1 Then NewOpacity = 0.1
+        Me.Opacity = NewOpacity
     End Sub
 
     ''' <summary>
     ''' Load calls ResetSize, which applies StartSize, so StartSize must carry the current size or
     ''' the clone jumps to 250x250. Both scraps then reference the same Bitmap instance.
     ''' </summary>
-    Private Sub CloneToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles mnuContextClone.Click
+    Private Sub mnuContextClone_Click(sender As Object, e As EventArgs) Handles mnuContextClone.Click
         Dim f As New frmScrap
         f.StartPosition = FormStartPosition.Manual
         f.Bounds = Me.Bounds
@@ -373,11 +373,11 @@ Public Class frmScrap
         End Try
     End Sub
 
-    Private Sub TopmostToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPositionTopmost.Click
+    Private Sub mnuPositionTopmost_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPositionTopmost.Click
         SetPosition(WindowPosition.Topmost)
     End Sub
 
-    Private Sub NormalToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPositionNormal.Click
+    Private Sub mnuPositionNormal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPositionNormal.Click
         SetPosition(WindowPosition.Normal)
     End Sub
 

@@ -1015,7 +1015,7 @@ Partial Public Class frmSettings
     End Sub
 
 
-    Private Sub UpdateStatusChanged(sender As System.Object, e As UpdateEventArgs) Handles UpdateNotifier.UpdateStatuseChanged
+    Private Sub UpdateStatusChanged(sender As System.Object, e As UpdateEventArgs) Handles UpdateNotifier.UpdateStatusChanged
         ' The notifier can raise this event off the UI thread. Invoke runs UpdateControls on the
         ' UI thread and waits for it.
         If InvokeRequired Then
@@ -1137,7 +1137,7 @@ Partial Public Class frmSettings
 
     End Sub
 
-    Private Sub chkRemember_CheckedChanged(sender As Object, e As EventArgs) Handles chkRestoreAtStartup.CheckedChanged
+    Private Sub chkRestoreAtStartup_CheckedChanged(sender As Object, e As EventArgs) Handles chkRestoreAtStartup.CheckedChanged
         AddToQueue("Startup", "RestoreAtStartup", chkRestoreAtStartup.Checked)
     End Sub
 

@@ -304,7 +304,7 @@ Public Class frmUpdateWeb
         bw.CancelAsync()
     End Sub
 
-    Private Sub UpdateStatusChanged(sender As Object, e As UpdateEventArgs) Handles UpdateNotifier.UpdateStatuseChanged
+    Private Sub UpdateStatusChanged(sender As Object, e As UpdateEventArgs) Handles UpdateNotifier.UpdateStatusChanged
         ' Updater events can be raised on other threads, so they are marshalled to the UI thread
         ' here.
         If InvokeRequired = True Then

@@ -466,48 +466,46 @@ Module mdlColor
 
     Public Function BlendColors(ByVal Color1 As Color, ByVal Color2 As Color, Optional ByVal BlendAmount As Byte = 128) As Color
         ' This function blend the Color1 with Color2 and returns it blend color.
-        Dim String1A As Integer = Color1.A, String1R As Integer = Color1.R, String1G As Integer = Color1.G, String1B As Integer = Color1.B
-        Dim String2A As Integer = Color2.A, String2R As Integer = Color2.R, String2G As Integer = Color2.G, String2B As Integer = Color2.B
+        Dim Color1A As Integer = Color1.A, Color1R As Integer = Color1.R, Color1G As Integer = Color1.G, Color1B As Integer = Color1.B
+        Dim Color2A As Integer = Color2.A, Color2R As Integer = Color2.R, Color2G As Integer = Color2.G, Color2B As Integer = Color2.B
         Dim OutputA, OutputR, OutputG, OutputB As Integer
 
         ' A fully transparent side takes the other side's RGB, so only alpha fades. Blending
         ' Transparent with red at 128 gives red at alpha 127 instead of a pale red.
-        If String1A = 0 Then ' Fully transparent (compatibility with early versions)
-            String1R = String2R
-            String1G = String2G
-            String1B = String2B
-        ElseIf String2A = 0 Then
-            String2R = String1R
-            String2G = String1G
-            String2B = String1B
+        If Color1A = 0 Then ' Fully transparent (compatibility with early versions)
+            Color1R = Color2R
+            Color1G = Color2G
+            Color1B = Color2B
+        ElseIf Color2A = 0 Then
+            Color2R = Color1R
+            Color2G = Color1G
+            Color2B = Color1B
         End If
 
         ' BlendAmount weights Color1: 255 gives Color1 and 0 gives Color2. Black and white at 128
         ' give (0*128 + 255*127)/255 = 127.
-        OutputA = CInt(((String1A * BlendAmount) + (String2A * (255 - BlendAmount))) / 255)
-        OutputR = CInt(((String1R * BlendAmount) + (String2R * (255 - BlendAmount))) / 255)
-        OutputG = CInt(((String1G * BlendAmount) + (String2G * (255 - BlendAmount))) / 255)
-        OutputB = CInt(((String1B * BlendAmount) + (String2B * (255 - BlendAmount))) / 255)
+        OutputA = CInt(((Color1A * BlendAmount) + (Color2A * (255 - BlendAmount))) / 255)
+        OutputR = CInt(((Color1R * BlendAmount) + (Color2R * (255 - BlendAmount))) / 255)
+        OutputG = CInt(((Color1G * BlendAmount) + (Color2G * (255 - BlendAmount))) / 255)
+        OutputB = CInt(((Color1B * BlendAmount) + (Color2B * (255 - BlendAmount))) / 255)
 
         Return Color.FromArgb(OutputA, OutputR, OutputG, OutputB)
 
     End Function
 
     Public Function MatchColorHue(ByVal Color1 As Color, ByVal Color2 As Color) As Color
-        Dim String1R As Integer, String1G As Integer, String1B As Integer
-        Dim String2R As Integer, String2G As Integer, String2B As Integer
+        Dim Hue1 As Integer, Saturation1 As Integer, Lightness1 As Integer
+        Dim Hue2 As Integer, Saturation2 As Integer, Lightness2 As Integer
         Dim OutputH, OutputS, OutputL As Integer
 
-        ' RGBtoHSL fills String1R/G/B and String2R/G/B with hue, saturation and lightness, in that
-        ' order. The result takes its hue from Color2 and its saturation and lightness from
-        ' Color1.
-        RGBtoHSL(Color1.R, Color1.G, Color1.B, String1R, String1G, String1B)
-        RGBtoHSL(Color2.R, Color2.G, Color2.B, String2R, String2G, String2B)
+        ' The result takes its hue from Color2 and its saturation and lightness from Color1.
+        RGBtoHSL(Color1.R, Color1.G, Color1.B, Hue1, Saturation1, Lightness1)
+        RGBtoHSL(Color2.R, Color2.G, Color2.B, Hue2, Saturation2, Lightness2)
 
         ' Use Color2 H value for Color1 (Color1 in Hue now matches Color2)
-        OutputH = String2R
-        OutputS = String1G
-        OutputL = String1B
+        OutputH = Hue2
+        OutputS = Saturation1
+        OutputL = Lightness1
 
         Return HSLtoColor(OutputH, OutputS, OutputL)
 

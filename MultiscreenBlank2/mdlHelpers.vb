@@ -126,11 +126,11 @@ Public Module mdlHelpers
     Public Function FitToAspectRatio(Outer As Rectangle, Inner As Rectangle) As Rectangle
         If Outer.Width = Nothing Or Outer.Height = Nothing Or Inner.Width = Nothing Or Inner.Height = Nothing Then Return New Rectangle(0, 0, 0, 0)
         Dim aspect As Double = (Inner.Width / Inner.Height)
-        Dim outespect As Double = (Outer.Width / Outer.Height)
+        Dim outerAspect As Double = (Outer.Width / Outer.Height)
         Dim x As Integer, y As Integer, w As Integer, h As Integer
         ' A relatively wider Inner fills the full width with bands above and below. Otherwise it
         ' fills the full height with bands at the sides.
-        If (aspect > outespect) Then
+        If (aspect > outerAspect) Then
             w = Outer.Width
             h = CInt(Outer.Width / aspect)
             y = CInt((Outer.Height - h) / 2)

@@ -84,10 +84,10 @@ Module mdlScreenSize
     ''' </summary>
     Public Function GetRealScreenBounds(DeviceName As String) As Size
         Dim res As Size
-        Dim side = CreateDC(Nothing, DeviceName, Nothing, IntPtr.Zero)
-        Dim w = GetDeviceCaps(side, 118)
-        Dim h = GetDeviceCaps(side, 117)
-        DeleteDC(side)
+        Dim hdc = CreateDC(Nothing, DeviceName, Nothing, IntPtr.Zero)
+        Dim w = GetDeviceCaps(hdc, 118)
+        Dim h = GetDeviceCaps(hdc, 117)
+        DeleteDC(hdc)
         res = New Size(w, h)
         Return res
     End Function
@@ -99,14 +99,14 @@ Module mdlScreenSize
     ''' </summary>
     Public Function GetRealScreenDPI(DeviceName As String) As SizeF
         Dim DPI As SizeF
-        Dim side = CreateDC(Nothing, DeviceName, Nothing, IntPtr.Zero)
-        Dim w = GetDeviceCaps(side, 118)
-        Dim h = GetDeviceCaps(side, 117)
-        Dim physwidth = GetDeviceCaps(side, 8)
-        Dim physheight = GetDeviceCaps(side, 10)
+        Dim hdc = CreateDC(Nothing, DeviceName, Nothing, IntPtr.Zero)
+        Dim w = GetDeviceCaps(hdc, 118)
+        Dim h = GetDeviceCaps(hdc, 117)
+        Dim physwidth = GetDeviceCaps(hdc, 8)
+        Dim physheight = GetDeviceCaps(hdc, 10)
         Dim dpix As Single = ((w / physwidth) * 96)
         Dim dpiy As Single = ((h / physheight) * 96)
-        DeleteDC(side)
+        DeleteDC(hdc)
         DPI = New SizeF(dpix, dpiy)
         Return DPI
     End Function

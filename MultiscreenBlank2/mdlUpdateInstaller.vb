@@ -286,8 +286,8 @@ Module mdlUpdateInstaller
         If uData.Version = "" Then Return uData
 
         ' Check if payload is newer than current version. (Configuration must be newer version to use)
-        Dim thsVersion = GetAppVersionString()
-        If (CompareVersion(thsVersion, uData.Version) = AgeDifference.Newer) Then
+        Dim thisVersion = GetAppVersionString()
+        If (CompareVersion(thisVersion, uData.Version) = AgeDifference.Newer) Then
             mdlUpdater.UpdateNotifier.SetUpdateStatus(AppUpdateStatus.ReadyToInstall, uData)
             uData.UpdateAvailable = True
         End If
@@ -414,8 +414,8 @@ Module mdlUpdateInstaller
         ' This lets us detect if the same update keeps failing to install.
 
         Dim updateini As New INIFile(GetUserFilePath("Update", "update.ini", True, True), True)
-        Dim rptval As Integer = updateini.GetInteger("MultiscreenBlank", "InstallAttemptCount", 0)
-        updateini.WriteInteger("MultiscreenBlank", "InstallAttemptCount", rptval + 1)
+        Dim attemptCount As Integer = updateini.GetInteger("MultiscreenBlank", "InstallAttemptCount", 0)
+        updateini.WriteInteger("MultiscreenBlank", "InstallAttemptCount", attemptCount + 1)
         ' The helper checks the payload's hash again before running it, unless unverified files are allowed.
         updateini.WriteBoolean("MultiscreenBlank", "SkipValidation", Config.GetBoolean("Updater", "SkipValidation", False))
         updateini.Save(ConfigFileFormat.Sectioned, 1)

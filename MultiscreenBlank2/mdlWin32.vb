@@ -407,7 +407,7 @@ Module mdlWin32
         Return Nothing
     End Function
 
-    Public Function CopyFromScreeng(gdest As Graphics, upperLeftSource As Point, upperLeftDestination As Point, blockRegionSize As Size) As Bitmap
+    Public Function CopyFromScreen(gdest As Graphics, upperLeftSource As Point, upperLeftDestination As Point, blockRegionSize As Size) As Bitmap
         ' FromHwnd(IntPtr.Zero) gives a Graphics object for the whole screen.
         Using gsrc As Graphics = Graphics.FromHwnd(IntPtr.Zero)
             Dim hSrcDC As IntPtr = gsrc.GetHdc()

@@ -11,8 +11,8 @@ Namespace My
                 Else
                     My.Forms.frmMain.ProcessCommandLine(e.CommandLine)
                 End If
-            Catch b As Exception
-                MsgBox("fatal: Unable to create instance" & vbCrLf & vbCrLf & b.Message, MsgBoxStyle.Critical)
+            Catch ex As Exception
+                MsgBox("fatal: Unable to create instance" & vbCrLf & vbCrLf & ex.Message, MsgBoxStyle.Critical)
             End Try
         End Sub
 
