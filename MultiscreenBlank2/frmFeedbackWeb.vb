@@ -22,13 +22,11 @@ Public Class frmFeedbackWeb
     End Sub
 
     ''' <summary>
-    ''' &amp;H2E0 is WM_DPICHANGED. WParam carries the new Y DPI in its high word and the X DPI in
-    ''' its low word.
+    ''' WM_DPICHANGED carries the new Y DPI in the high word of WParam and the X DPI in its low
+    ''' word.
     ''' </summary>
     Protected Overrides Sub WndProc(ByRef m As Message)
-        Const wmDpiChange As Integer = &H2E0
-
-        If m.Msg = wmDpiChange Then
+        If m.Msg = WM_DPICHANGED Then
             Dim Y = m.WParam.ToInt32() >> 16
             Dim X = m.WParam.ToInt32() And &HFFFF
 
@@ -69,7 +67,7 @@ Public Class frmFeedbackWeb
                 DocRef2.Window.ScrollTo(ScrollPos.X, ScrollPos.Y)
             End If
 
-        ElseIf m.Msg = &H1A Then
+        ElseIf m.Msg = WM_WININICHANGE Then
             ' LParam is not always a string. Any failure to read it is ignored.
             Try
                 If Marshal.PtrToStringUni(m.LParam) = "ImmersiveColorSet" Then

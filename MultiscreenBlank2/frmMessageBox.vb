@@ -111,7 +111,7 @@ Public Class frmMessageBox
 
         'max width = 8" * 96dpi = 768
         tmpClientWidth = Math.Min(tmpClientWidth, Math.Min(768, Screen.FromHandle(Me.Handle).WorkingArea.Width - (Me.Width - Me.ClientSize.Width)))
-        txtMessageTitle.Width = tmpClientWidth - txtMessageBody.Left - 16
+        txtMessageTitle.Width = tmpClientWidth - txtMessageBody.Left - dlgSpace
         txtMessageBody.Width = txtMessageTitle.Width
 
         ' With a fixed width and unbounded height, word-wrapped text grows downward instead of
@@ -130,9 +130,9 @@ Public Class frmMessageBox
         ' The title's Top is reused as the bottom margin. If there is no text and no icon, the
         ' body's Top is added as well.
         Dim tmpClientHeight As Integer = txtMessageBody.Top + txtMessageBody.Height + txtMessageTitle.Top + IIf(MessageText = "" And picIcon.Image Is Nothing, txtMessageBody.Top, 0)
-        ' The icon gets the same margin below as above, then 16 px is added before the button
+        ' The icon gets the same margin below as above, then dlgSpace is added before the button
         ' panel.
-        tmpClientHeight = Max(tmpClientHeight, picIcon.Top + picIcon.Height + picIcon.Top) + 16
+        tmpClientHeight = Max(tmpClientHeight, picIcon.Top + picIcon.Height + picIcon.Top) + dlgSpace
         Me.ClientSize = New Size(tmpClientWidth, tmpClientHeight + pnlControls.Height)
 
 
@@ -192,7 +192,7 @@ Public Class frmMessageBox
         'Setup ESC Button
         If Buttons And DialogButtonFlags.Cancel Then
             Me.CancelButton = cmdCancel
-        ElseIf (Buttons And Not (1 << 7)) = DialogButtonFlags.OK Then
+        ElseIf (Buttons And Not DialogButtonFlags.Help) = DialogButtonFlags.OK Then
             Me.CancelButton = cmdOK
         Else
             ' With no Escape button, FormClosing rejects any Cancel result, so the close box
@@ -347,7 +347,7 @@ Public Class frmMessageBox
 
     Protected Overrides Sub WndProc(ByRef m As Message)
 
-        If m.Msg = &H2E0 Then ' WM_DPICHANGED
+        If m.Msg = WM_DPICHANGED Then
             ' WParam carries the Y dpi in the high word and the X dpi in the low word.
             Dim dpiY = (m.WParam.ToInt32() >> 16)
             Dim dpiX = (m.WParam.ToInt32() And &HFFFF)
@@ -360,7 +360,7 @@ Public Class frmMessageBox
 
             curScales = New SizeF(curScales.Width * oldScales.Width, curScales.Height * oldScales.Height)
 
-        ElseIf m.Msg = &H1A Then 'WM_SETTINGCHANGE
+        ElseIf m.Msg = WM_WININICHANGE Then 'WM_SETTINGCHANGE
             Try
                 ' For other setting changes, lParam may be zero or hold another string. Any
                 ' failure is ignored so the message still reaches MyBase.

@@ -657,7 +657,7 @@ Partial Public Class frmMirror
         pci.cbSize = Marshal.SizeOf(pci)
 
         If GetCursorInfo(pci) Then
-            If pci.flags = 1 Then 'Cursor is showing
+            If pci.flags = CURSOR_SHOWING Then
                 iconHandle = CopyIcon(pci.hCursor)
                 Dim cursorIconInfo As ICONINFO
                 If GetIconInfo(iconHandle, cursorIconInfo) Then

@@ -73,12 +73,12 @@ Partial Public Class frmSettings
     End Sub
 
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
-        ' 0x2E0 is WM_DPICHANGED; the high word of WParam is the new Y DPI and the low word the
+        ' For WM_DPICHANGED, the high word of WParam is the new Y DPI and the low word the
         ' new X DPI. FormScaleFactor holds the total scale applied so far, so dividing by it and
         ' multiplying by dpi/96 gives the change still needed. For example, a form already at 1.5
         ' that moves to a 96 DPI screen gets (1 / 1.5) * (96 / 96) = 0.667, and one moving from
         ' 1.0 to 144 DPI gets 1.5.
-        If m.Msg = &H2E0 Then
+        If m.Msg = WM_DPICHANGED Then
             Dim dpiy As Integer = m.WParam.ToInt32() >> 16
             Dim dpix As Integer = m.WParam.ToInt32() And &HFFFF
             Dim diffFontSize As Single = Me.Font.Size
@@ -90,7 +90,7 @@ Partial Public Class frmSettings
             ' controls laid out by font match the new size.
             Me.Font = New Font(Me.Font.FontFamily, diffFontSize * diffFontScale.Width)
             Scale(diffFontScale)
-        ElseIf m.Msg = &H1A Then
+        ElseIf m.Msg = WM_WININICHANGE Then
             Try
                 If Marshal.PtrToStringUni(m.LParam) = "ImmersiveColorSet" Then UpdateTheme()
             Catch ex As Exception

@@ -26,7 +26,7 @@ Public Class frmUpdateWeb
     End Sub
 
     Protected Overrides Sub WndProc(ByRef m As Message)
-        If m.Msg = &H2E0 Then 'WM_DPICHANGED
+        If m.Msg = WM_DPICHANGED Then
             ' WM_DPICHANGED packs the new vertical DPI in the high word of wParam and the
             ' horizontal DPI in the low word.
             Dim dpy As Integer = m.WParam.ToInt32() >> 16
@@ -58,7 +58,7 @@ Public Class frmUpdateWeb
             ZoomWB(newDpiScale.Width * 100)
 
             If wb.Document IsNot Nothing Then wb.Document.Window.ScrollTo(currentWBPageScroll.X, currentWBPageScroll.Y)
-        ElseIf m.Msg = 26 Then
+        ElseIf m.Msg = WM_WININICHANGE Then
             Try
                 If Marshal.PtrToStringUni(m.LParam) = "ImmersiveColorSet" Then
                     UpdateTheme()

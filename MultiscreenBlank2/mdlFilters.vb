@@ -11,7 +11,7 @@ Module mdlFilters
     Private Const BITS_PER_PIXEL As Integer = 32
     Private Const BYTES_PER_PIXEL As Integer = BITS_PER_PIXEL \ 8
 
-    Private Const UsePixelFormat As Integer = &H26200A '// 2498570 = Format32bppArgb
+    Private Const UsePixelFormat As Integer = PixelFormat.Format32bppArgb
     '// Constants for the rgbaArr variable
     Private Const CH_B As Integer = 0
     Private Const CH_G As Integer = 1

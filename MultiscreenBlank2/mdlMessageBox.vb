@@ -120,11 +120,11 @@ Public Module mdlMessageBox
         ' specific tests overwrite partial matches: 5 (RetryCancel) also matches the OkCancel and
         ' YesNo bits, so this order must be kept.
         If (Buttons And MsgBoxStyle.OkOnly) = 0 Then appbuttonflags = DialogButtonFlags.OK
-        If (Buttons And MsgBoxStyle.OkCancel) = MsgBoxStyle.OkCancel Then appbuttonflags = 3 '(DialogButtonFlags.OK, DialogButtonFlags.Cancel)
-        If (Buttons And MsgBoxStyle.YesNo) = MsgBoxStyle.YesNo Then appbuttonflags = &HC '(DialogButtonFlags.Yes, DialogButtonFlags.No)
-        If (Buttons And MsgBoxStyle.AbortRetryIgnore) = MsgBoxStyle.AbortRetryIgnore Then appbuttonflags = &H70
-        If (Buttons And MsgBoxStyle.YesNoCancel) = MsgBoxStyle.YesNoCancel Then appbuttonflags = &HE '(DialogButtonFlags.Yes, DialogButtonFlags.No, DialogButtonFlags.Cancel)
-        If (Buttons And MsgBoxStyle.RetryCancel) = MsgBoxStyle.RetryCancel Then appbuttonflags = &H22 '(DialogButtonFlags.Retry, DialogButtonFlags.Cancel)
+        If (Buttons And MsgBoxStyle.OkCancel) = MsgBoxStyle.OkCancel Then appbuttonflags = DialogButtonFlags.OK Or DialogButtonFlags.Cancel
+        If (Buttons And MsgBoxStyle.YesNo) = MsgBoxStyle.YesNo Then appbuttonflags = DialogButtonFlags.Yes Or DialogButtonFlags.No
+        If (Buttons And MsgBoxStyle.AbortRetryIgnore) = MsgBoxStyle.AbortRetryIgnore Then appbuttonflags = DialogButtonFlags.Abort Or DialogButtonFlags.Retry Or DialogButtonFlags.Ignore
+        If (Buttons And MsgBoxStyle.YesNoCancel) = MsgBoxStyle.YesNoCancel Then appbuttonflags = DialogButtonFlags.Yes Or DialogButtonFlags.No Or DialogButtonFlags.Cancel
+        If (Buttons And MsgBoxStyle.RetryCancel) = MsgBoxStyle.RetryCancel Then appbuttonflags = DialogButtonFlags.Retry Or DialogButtonFlags.Cancel
 
         ' Exclamation (48) combines the Critical (16) and Question (32) bits, so its test must
         ' stay last.

@@ -85,8 +85,8 @@ Module mdlScreenSize
     Public Function GetRealScreenBounds(DeviceName As String) As Size
         Dim res As Size
         Dim hdc = CreateDC(Nothing, DeviceName, Nothing, IntPtr.Zero)
-        Dim w = GetDeviceCaps(hdc, 118)
-        Dim h = GetDeviceCaps(hdc, 117)
+        Dim w = GetDeviceCaps(hdc, DeviceCap.DESKTOPHORZRES)
+        Dim h = GetDeviceCaps(hdc, DeviceCap.DESKTOPVERTRES)
         DeleteDC(hdc)
         res = New Size(w, h)
         Return res
@@ -100,10 +100,10 @@ Module mdlScreenSize
     Public Function GetRealScreenDPI(DeviceName As String) As SizeF
         Dim DPI As SizeF
         Dim hdc = CreateDC(Nothing, DeviceName, Nothing, IntPtr.Zero)
-        Dim w = GetDeviceCaps(hdc, 118)
-        Dim h = GetDeviceCaps(hdc, 117)
-        Dim physwidth = GetDeviceCaps(hdc, 8)
-        Dim physheight = GetDeviceCaps(hdc, 10)
+        Dim w = GetDeviceCaps(hdc, DeviceCap.DESKTOPHORZRES)
+        Dim h = GetDeviceCaps(hdc, DeviceCap.DESKTOPVERTRES)
+        Dim physwidth = GetDeviceCaps(hdc, DeviceCap.HORZRES)
+        Dim physheight = GetDeviceCaps(hdc, DeviceCap.VERTRES)
         Dim dpix As Single = ((w / physwidth) * 96)
         Dim dpiy As Single = ((h / physheight) * 96)
         DeleteDC(hdc)

@@ -106,7 +106,7 @@ Public Module mdlUpdater
     Public Function ShouldCheckForUpdates() As Boolean
         Dim mode As UpdateMode = GetUpdateMode()
 
-        If mode = 0 Then
+        If mode = UpdateMode.Disabled Then
             ' Disabled updates
             Return False
         End If
@@ -140,7 +140,7 @@ Public Module mdlUpdater
 
         ' Portable (zip-based) versions can not permanently automatically update
         ' Override automatic modes settings to disable automatic updating
-        If mode <> 0 Then
+        If mode <> UpdateMode.Disabled Then
             If Not InstallVariantAllowsAutoUpdate() Then
                 mode = UpdateMode.NotifyWhenAvailable
             End If

@@ -253,7 +253,6 @@ Module mdlWin32
 #Region "Capturing Screenshots"
     Public Const CURSOR_SHOWING As Integer = &H1
     Public Const DI_NORMAL As Integer = &H3
-    Private Const CursorShowing As Integer = &H1
 
     <StructLayout(LayoutKind.Sequential)>
     Public Structure POINTAPI
@@ -341,7 +340,7 @@ Module mdlWin32
         If GetCursorInfo(pci) Then
             ' This is an exact comparison, so any flag value other than 1 falls through to
             ' Nothing.
-            If pci.flags = CursorShowing Then
+            If pci.flags = CURSOR_SHOWING Then
                 ' A copy is taken so this handle can be destroyed without touching the system
                 ' cursor.
                 Dim hicon As IntPtr = CopyIcon(pci.hCursor)
@@ -413,9 +412,8 @@ Module mdlWin32
             Dim hSrcDC As IntPtr = gsrc.GetHdc()
             Dim hDC As IntPtr = gdest.GetHdc()
 
-            ' &HCC0020 is SRCCOPY. It copies the block from the screen point to the destination
-            ' point unchanged.
-            Dim retval As Integer = BitBlt(hDC, upperLeftDestination.X, upperLeftDestination.Y, blockRegionSize.Width, blockRegionSize.Height, hSrcDC, upperLeftSource.X, upperLeftSource.Y, &HCC0020)
+            ' SourceCopy copies the block from the screen point to the destination point unchanged.
+            BitBlt(hDC, upperLeftDestination.X, upperLeftDestination.Y, blockRegionSize.Width, blockRegionSize.Height, hSrcDC, upperLeftSource.X, upperLeftSource.Y, CopyPixelOperation.SourceCopy)
 
             ' Both HDCs are released before the source Graphics object is disposed. gdest stays
             ' owned by the caller.
