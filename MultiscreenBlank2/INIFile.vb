@@ -135,7 +135,7 @@ Public Class INIFile
                     ' A line with no separator has no second part, so this throws; the key is then
                     ' stored with an empty value.
                     Try
-                        curValue = DirectCast(lineparts(1), String).TrimStart(" "c)
+                        curValue = lineparts(1).TrimStart(" "c)
                     Catch ex As Exception
                         curValue = ""
                     End Try
@@ -148,7 +148,7 @@ Public Class INIFile
                         ' A quoted value loses its spaces outside the quotes and the quotes
                         ' themselves, so ' " a b " ' gives " a b ". Any other value loses spaces
                         ' and any mix of double and single quotes at both ends.
-                        curValue = DirectCast(lineparts(1), String).Trim(" "c)
+                        curValue = lineparts(1).Trim(" "c)
                         If (valPaddingStr = "'" Or valPaddingStr = """") AndAlso curValue.Length > 1 AndAlso curValue(curValue.Length - 1) = valPaddingStr Then curValue = curValue.Substring(1, curValue.Length - 2) Else curValue = curValue.Trim(" "c, Chr(34), "'"c)
                     End If
                     If valPaddingStr = "'" Or valPaddingStr = """" Then
@@ -400,8 +400,7 @@ Public Class INIFile
         Try
             ' Only a FormatException, such as from non-numeric or empty text, falls back to the
             ' default. A number beyond Integer range throws OverflowException to the caller.
-            Dim r As Integer = Convert.ToInt32(str)
-            Return r
+            Return Convert.ToInt32(str)
         Catch ex As System.FormatException
             Return [Default]
         End Try
@@ -416,8 +415,7 @@ Public Class INIFile
         Dim str As String = _GetValue(Key, [Default])
         'Maybe a bit of internationalization?
         Try
-            Dim r As Single = Convert.ToSingle(str.Replace(",", "."), System.Globalization.CultureInfo.InvariantCulture)
-            Return r
+            Return Convert.ToSingle(str.Replace(",", "."), System.Globalization.CultureInfo.InvariantCulture)
         Catch ex As System.FormatException
             Return [Default]
         End Try
@@ -429,8 +427,7 @@ Public Class INIFile
     End Function
     Public Overloads Function GetBoolean(ByVal Key As String, ByVal [Default] As Boolean) As Boolean
         Dim str As String = _GetValue(Key, [Default])
-        Dim r As Boolean = mdlHelpers.StringToBool(str)
-        Return r
+        Return mdlHelpers.StringToBool(str)
     End Function
 #End Region
 

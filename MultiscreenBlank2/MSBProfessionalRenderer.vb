@@ -86,11 +86,6 @@ Public Class MSBProfessionalRenderer
         Dim r As Rectangle = New Rectangle(e.ImageRectangle.X + 6, e.ImageRectangle.Y + 2, e.ImageRectangle.Width - 6, e.ImageRectangle.Height - 6)
         Dim img As Image = e.Image
 
-        Dim ParentOwnerDropdown As ToolStripDropDownMenu = Nothing
-        If TypeOf e.Item Is ToolStripMenuItem Then
-            Dim menuItem As ToolStripMenuItem = TryCast(e.Item, ToolStripMenuItem)
-        End If
-
         If r <> Rectangle.Empty AndAlso Not img Is Nothing Then
 
             If Not e.Item.Enabled Then

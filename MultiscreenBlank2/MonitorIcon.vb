@@ -157,10 +157,6 @@ Public Class MonitorIcon
             Dim SelectPen As New Pen(If(IsDarkTheme, Color.White, Color.Black), 3 * Scale) With {.DashStyle = Drawing2D.DashStyle.Dash}
             DrawRoundedRectangle(e.Graphics, SelectPen, Bounds, Corners, Drawing2D.SmoothingMode.HighSpeed)
         End If
-
-        If IsHover Then
-            Dim HoverPen As New Pen(If(IsDarkTheme, Color.FromArgb(160, 160, 160), Color.FromArgb(96, 96, 96)), 3 * Scale) With {.DashStyle = Drawing2D.DashStyle.Dash}
-        End If
     End Sub
 
     Private Sub MonitorIcon_MouseEnter(sender As Object, e As EventArgs) Handles Me.MouseEnter

@@ -30,8 +30,6 @@ Public Class frmFeedbackWeb
             Dim Y = m.WParam.ToInt32() >> 16
             Dim X = m.WParam.ToInt32() And &HFFFF
 
-            Dim ODFS = Font.Size
-
             Dim newSF = New SizeF(X / 96, Y / 96)
 
             ' Divides out the scale already applied, so only the difference is used. At 1.25
@@ -245,14 +243,6 @@ Public Class frmFeedbackWeb
         Try
             wb.Document.GetElementById("stepstoreproduce").InnerHtml = frmMain.DumpHardwareConfig()
         Catch ex As Exception
-        End Try
-
-        Dim ffn As String = ""
-        Dim ffv As String = ""
-
-        Try
-
-        Catch
         End Try
     End Sub
 

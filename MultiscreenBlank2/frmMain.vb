@@ -1271,7 +1271,7 @@ Partial Public Class frmMain
                 NewWindow.SetKeyColor(KeyColor)
                 'Setting the background image
                 If Not ImageSource Is Nothing Then
-                    NewWindow.BackgroundImage = CType(ImageSource, Image)
+                    NewWindow.BackgroundImage = ImageSource
                 End If
                 NewWindow.Show()
                 'Taking screenshot if necessary

@@ -795,8 +795,7 @@ Partial Public Class frmMirror
                     (Rotation = 90 Or Rotation = 270) And (rot = 0 Or rot = 180) Then
                 'Rotating from an orientation that's landscape/portrait to portrait/landscape.
                 'Resize the form appropriately
-                Dim NewClientSize As New Size(ClientSize.Height, ClientSize.Width)
-                ClientSize = NewClientSize
+                ClientSize = New Size(ClientSize.Height, ClientSize.Width)
             End If
         End If
 

@@ -572,7 +572,7 @@ Public Class frmScrap
             SetWindowBackdropType(Me, mdlWin32.DwmSystemBackdropType.Auto)
             mdlWin32.SetWindowTranslucent(Me, False)
             mdlWin32.SetWindowBackdropType(Me, BackType)
-            mdlWin32.SetWindowTranslucent((Me), True)
+            mdlWin32.SetWindowTranslucent(Me, True)
         End If
         mnuContextDwmBackgroundNone.Checked = False
         mnuContextDwmBackgroundMica.Checked = False

@@ -549,8 +549,7 @@ Partial Public Class frmSettings
         If Not Config.GetString("VirtualScreens." & RectToStr(Bounds), "0", "") = "" Then
             Dim d As Dictionary(Of String, String) = Config.GetSection("VirtualScreens." & RectToStr(Bounds))
             For Each i As KeyValuePair(Of String, String) In d
-                Dim Add As Rectangle = StrToRect(i.Value)
-                ScreenBounds.Add(Add)
+                ScreenBounds.Add(StrToRect(i.Value))
             Next
         Else
             ' Virtual screen rectangles are relative to the display's top-left corner.
@@ -993,7 +992,7 @@ Partial Public Class frmSettings
     End Sub
 
     Private Sub cboUpdateSchedule_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboUpdateSchedule.SelectedIndexChanged
-        AddToQueue("Updater", "Frequency", CInt(cboUpdateSchedule.SelectedIndex))
+        AddToQueue("Updater", "Frequency", cboUpdateSchedule.SelectedIndex)
     End Sub
 
     Private Sub cboUpdateChannel_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboUpdateChannel.SelectedIndexChanged
@@ -1026,9 +1025,6 @@ Partial Public Class frmSettings
     End Sub
 
     Private Sub UpdateControls()
-        Dim info = UpdateNotifier.UpdateData
-        Dim status As AppUpdateStatus = UpdateNotifier.GetUpdateStatus()
-
         Dim updateDir As New IO.DirectoryInfo(AppDir("Update"))
         ' Clearing is offered only when the Update folder exists and holds files.
         If updateDir.Exists AndAlso updateDir.GetFiles.Length > 0 Then

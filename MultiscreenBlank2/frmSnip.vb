@@ -35,7 +35,7 @@ Public Class frmSnip
 
     Private Sub frmSnip_MouseDown(sender As Object, e As MouseEventArgs) Handles Me.MouseDown
         If e.Button = MouseButtons.Left Then
-            start = New Point(e.Location)
+            start = e.Location
             IsSelecting = True
         End If
     End Sub

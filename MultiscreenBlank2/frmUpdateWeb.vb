@@ -31,7 +31,6 @@ Public Class frmUpdateWeb
             ' horizontal DPI in the low word.
             Dim dpy As Integer = m.WParam.ToInt32() >> 16
             Dim dpx As Integer = m.WParam.ToInt32() And &HFFFF
-            Dim fSize As Single = Font.Size
             Dim newDpiScale As New SizeF(dpx / 96, dpy / 96)
 
             'Determine how much we need to scale the UI

@@ -39,7 +39,6 @@ Module mdlFilters
         Dim rgbaArr(count) As Byte
         Marshal.Copy(bmData.Scan0, rgbaArr, 0, count)
 
-        Dim x As Integer, y As Integer
         Dim peWidth As Integer = bmData.Width
         Dim peHeight As Integer = bmData.Height
 
@@ -117,7 +116,6 @@ Module mdlFilters
                                 rgbaArr(index4) = CByte(aByte)
                             End If
                         End If
-                        x += 4
                     Next
                 Next
 

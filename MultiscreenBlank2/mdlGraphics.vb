@@ -127,7 +127,7 @@ Public Module mdlGraphics
         For i As Integer = 0 To ByteCount - 1
             ' Index 3 of each pixel is alpha, so transparency is kept while the color channels
             ' flip, e.g. 200 becomes 55.
-            If (i Mod 4 <> 3) Then Bytes(i) = CType((Not Bytes(i)), Byte)
+            If (i Mod 4 <> 3) Then Bytes(i) = Not Bytes(i)
         Next
 
         Marshal.Copy(Bytes, 0, BData.Scan0, ByteCount)

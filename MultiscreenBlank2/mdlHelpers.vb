@@ -53,8 +53,7 @@ Public Module mdlHelpers
     ''' surrounding pair. str must not be Nothing.
     ''' </summary>
     Public Function DequoteString(str As String) As String
-        Dim tmp = str.Split(Chr(34))
-        Return Join(tmp, "")
+        Return Join(str.Split(Chr(34)), "")
     End Function
     ''' <summary>
     ''' Writes "X,Y,Width,Height" with no spaces, which is the format StrToRect reads back.

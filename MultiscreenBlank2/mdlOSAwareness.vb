@@ -16,8 +16,7 @@ Module mdlOSAwareness
     Public Function GetWindowsVersionNumber() As String
         Try
             Dim fv As FileVersionInfo = GetVersionInfo(Path.Combine(Environment.SystemDirectory, "kernel32.dll"))
-            Dim OutStr = fv.ProductMajorPart & "." & fv.ProductMinorPart & "." & fv.FileBuildPart
-            Return OutStr
+            Return fv.ProductMajorPart & "." & fv.ProductMinorPart & "." & fv.FileBuildPart
         Catch ex As Exception
             Return ""
         End Try

@@ -83,13 +83,11 @@ Module mdlScreenSize
     ''' screen's pixel size in device terms.
     ''' </summary>
     Public Function GetRealScreenBounds(DeviceName As String) As Size
-        Dim res As Size
         Dim hdc = CreateDC(Nothing, DeviceName, Nothing, IntPtr.Zero)
         Dim w = GetDeviceCaps(hdc, DeviceCap.DESKTOPHORZRES)
         Dim h = GetDeviceCaps(hdc, DeviceCap.DESKTOPVERTRES)
         DeleteDC(hdc)
-        res = New Size(w, h)
-        Return res
+        Return New Size(w, h)
     End Function
 
     ''' <summary>
@@ -98,7 +96,6 @@ Module mdlScreenSize
     ''' exception.
     ''' </summary>
     Public Function GetRealScreenDPI(DeviceName As String) As SizeF
-        Dim DPI As SizeF
         Dim hdc = CreateDC(Nothing, DeviceName, Nothing, IntPtr.Zero)
         Dim w = GetDeviceCaps(hdc, DeviceCap.DESKTOPHORZRES)
         Dim h = GetDeviceCaps(hdc, DeviceCap.DESKTOPVERTRES)
@@ -107,8 +104,7 @@ Module mdlScreenSize
         Dim dpix As Single = ((w / physwidth) * 96)
         Dim dpiy As Single = ((h / physheight) * 96)
         DeleteDC(hdc)
-        DPI = New SizeF(dpix, dpiy)
-        Return DPI
+        Return New SizeF(dpix, dpiy)
     End Function
 
 End Module

@@ -16,15 +16,10 @@ Public Module mdlUI
         Dim Bounds As Rectangle = btn.ClientRectangle
         Bounds.Inflate(-1, -1)
 
-        Dim finalback = BackColor
-        Dim finalfore = ForeColor
-        Dim finalborder = ForeColor
-        Dim finalfont = btn.Font
-
-        Using b As New SolidBrush(finalback)
+        Using b As New SolidBrush(BackColor)
             FillRoundedRectangle(g, b, Bounds, CInt(8.0! * ScaleFactor.Width), Drawing2D.SmoothingMode.HighSpeed)
 
-            Using p As New Pen(finalborder)
+            Using p As New Pen(ForeColor)
                 DrawRoundedRectangle(g, p, Bounds, CInt(8.0! * ScaleFactor.Width), Drawing2D.SmoothingMode.HighSpeed)
             End Using
 
@@ -32,8 +27,8 @@ Public Module mdlUI
             sf.LineAlignment = StringAlignment.Center
             sf.Alignment = StringAlignment.Center
 
-            Using TextBrush As New SolidBrush(finalfore)
-                g.DrawString(btn.Text.Replace("&", ""), finalfont, TextBrush, btn.ClientRectangle, sf)
+            Using TextBrush As New SolidBrush(ForeColor)
+                g.DrawString(btn.Text.Replace("&", ""), btn.Font, TextBrush, btn.ClientRectangle, sf)
             End Using
         End Using
     End Sub
@@ -143,7 +138,7 @@ Public Module mdlUI
     End Sub
 
     Private Sub cmd_MouseEnter(sender As Button, e As EventArgs)
-        HoveredButton = CType(sender, Button)
+        HoveredButton = sender
         sender.Refresh()
     End Sub
 
@@ -153,7 +148,7 @@ Public Module mdlUI
     End Sub
 
     Private Sub cmd_MouseDown(sender As Button, e As EventArgs)
-        PressedButton = CType(sender, Button)
+        PressedButton = sender
         sender.Refresh()
     End Sub
     Private Sub cmd_MouseUp(sender As Button, e As EventArgs)
@@ -163,7 +158,7 @@ Public Module mdlUI
     Private Sub cmd_KeyDown(sender As Button, e As KeyEventArgs)
         ' Space also presses a button, so it gets the same pressed look as a mouse press.
         If e.KeyCode = Keys.Space Then
-            PressedButton = CType(sender, Button)
+            PressedButton = sender
             sender.Refresh()
         End If
     End Sub

@@ -429,7 +429,7 @@ Module mdlUpdateInstaller
         ' Launch a copy of the installer, the original may be deleted during update
         p.Arguments = "/update /pid:" & CStr(Process.GetCurrentProcess.Id) & IIf(Restart, " /restart """ & Application.ExecutablePath & """", "")
 
-        Dim res = Process.Start(p)
+        Process.Start(p)
 
         ' Close running client instance for update
         My.Forms.frmMain.CloseApp(True)
@@ -459,7 +459,7 @@ Module mdlUpdateInstaller
         p.WorkingDirectory = AppDir("Update")
         p.FileName = UData.FileName
 
-        Dim res = Process.Start(p)
+        Process.Start(p)
         Return
     End Sub
 

@@ -202,8 +202,6 @@ Public Module mdlUpdater
     ''' </summary>
     ''' <param name="ManualCheck">Whether or not the check is manually being forced and should ignore the schedule.</param>
     Public Sub CheckForUpdates(Optional ManualCheck As Boolean = False)
-        Dim mode As UpdateMode = GetUpdateMode()
-
         ' Increase number of connections allowed per authority (server name)
         ' to allow for simultaneous checking, downloading of updates, and everything else
         ServicePointManager.DefaultConnectionLimit = 10

@@ -26,7 +26,7 @@ Module mdlVersionInfo
     ''' while Minor stays below 10 and Revision below 100.
     ''' </summary>
     Public Function GetAppVersionNum() As Integer
-        Return CInt(((My.Application.Info.Version.Major * 1000) + (My.Application.Info.Version.Minor * 100) + (My.Application.Info.Version.Revision)).ToString)
+        Return (My.Application.Info.Version.Major * 1000) + (My.Application.Info.Version.Minor * 100) + My.Application.Info.Version.Revision
     End Function
 
     ''' <summary>
@@ -49,7 +49,6 @@ Module mdlVersionInfo
             Throw New ArgumentException("Version must be specified as Major.Minor.Revision")
         End If
         Dim sVers() As String = str.Split(".")
-        Dim vers As New Version()
         Return New Version(Int32.Parse(sVers(0)), Int32.Parse(sVers(1)), 0, Int32.Parse(sVers(2)))
     End Function
 

@@ -127,9 +127,7 @@ Module mdlWin11Context
         Dim configFile As String = GetWindows11ContextAppConfigFile()
 
         ' An empty path makes File.Exists return False, so a missing app reads as disabled.
-        Dim fileExist As Boolean = File.Exists(configFile)
-
-        Return fileExist
+        Return File.Exists(configFile)
 
     End Function
 
