@@ -281,10 +281,6 @@ Module mdlWin32
     Public Function GetCursorInfo(<Out> ByRef pci As CURSORINFO) As Boolean
     End Function
 
-    <DllImport("gdi32.dll", ExactSpelling:=True, CharSet:=CharSet.Auto, SetLastError:=True)>
-    Public Function BitBlt(ByVal hDC As IntPtr, ByVal x As Integer, ByVal y As Integer, ByVal nWidth As Integer, ByVal nHeight As Integer, ByVal hSrcDC As IntPtr, ByVal xSrc As Integer, ByVal ySrc As Integer, ByVal dwRop As Integer) As Integer
-    End Function
-
     <DllImport("user32.dll")>
     Public Function CopyIcon(ByVal hIcon As IntPtr) As IntPtr
     End Function
